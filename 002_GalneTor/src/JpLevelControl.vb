@@ -1,0 +1,143 @@
+Friend Class JpLevelControl : Inherits Panel
+
+    Private WithEvents mChexBox As Windows.Forms.CheckBox
+    Private WithEvents mPanel As Windows.Forms.Panel
+
+    Public MenuParent As JpLevelControl
+
+    Public Event CheckedChanged()
+    Public Event ChildNameChanged()
+
+    Public NamaMenu As String
+
+    Public ReadOnly Property Child() As Panel
+        Get
+            Return Me.mPanel
+        End Get
+    End Property
+
+    Private mChildName As String
+    Public Property ChildName() As String
+        Get
+            Return mChildName
+        End Get
+        Set(ByVal value As String)
+            Me.mChildName = value
+            RaiseEvent ChildNameChanged()
+        End Set
+    End Property
+
+    Public Property Checked() As Boolean
+        Get
+            Return Me.mChexBox.Checked
+        End Get
+        Set(ByVal value As Boolean)
+            Me.mChexBox.Checked = value
+        End Set
+    End Property
+
+    Public Sub New(ByVal mMainParent As Panel)
+        Me.mChexBox = New Windows.Forms.CheckBox()
+        Me.mPanel = New Windows.Forms.Panel()
+
+        Me.Dock = DockStyle.Top
+
+        Me.Controls.Add(Me.mChexBox)
+        Me.Controls.Add(Me.mPanel)
+
+        With Me.mChexBox
+            .Dock = DockStyle.Top
+            .SendToBack()
+            .ForeColor = Color.White
+            .Padding = New Padding(10, 5, 5, 5)
+            .Font = New Font(.Font.FontFamily, 10)
+            .AutoSize = True
+            .Height = 20
+            mMainParent.AutoScrollMinSize = New Size(mMainParent.Width - 200, mMainParent.AutoScrollMinSize.Height + .Height)
+        End With
+
+        With Me.mPanel
+            .Dock = DockStyle.Fill
+            .BringToFront()
+            .Visible = True
+        End With
+
+        Me.ResizeControl()
+
+    End Sub
+
+
+    Sub ResizeControl()
+        Dim Height As Integer = mChexBox.Height
+        If mChexBox.Checked And mPanel.Controls.Count > 0 Then
+            For Each x As Control In mPanel.Controls
+                If x.Visible Then Height += x.Height
+            Next
+        End If
+
+        Me.Height = Height
+
+
+        If Me.MenuParent IsNot Nothing Then
+            Me.MenuParent.ResizeControl()
+        End If
+
+
+    End Sub
+
+
+    Private Sub JpLevelControl_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ParentChanged
+        If Me.Parent IsNot Nothing Then
+            Me.BringToFront()
+        End If
+    End Sub
+
+    Private Sub mChexBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mChexBox.CheckedChanged
+        mPanel.Visible = mChexBox.Checked
+        ResizeControl()
+        RaiseEvent CheckedChanged()
+    End Sub
+
+    Private Sub JpLevelControl_ChildNameChanged() Handles Me.ChildNameChanged
+        If ChildName = "root" Then
+            mChexBox.BackColor = Color.FromArgb(43, 87, 154)
+            mPanel.BackColor = Color.DimGray
+        Else
+            Select Case Me.Parent.BackColor
+                Case Color.DimGray
+                    mChexBox.BackColor = Color.DimGray
+                    mPanel.BackColor = Color.Gray
+                    mChexBox.Padding = New Padding(50, 10, 10, 10)
+
+                Case Color.Gray
+                    mChexBox.BackColor = Color.Gray
+                    mPanel.BackColor = Color.DarkGray
+                    mChexBox.Padding = New Padding(100, 10, 10, 10)
+
+                Case Color.DarkGray
+                    mChexBox.BackColor = Color.DarkGray
+                    mPanel.BackColor = Color.Silver
+                    mChexBox.Padding = New Padding(150, 10, 10, 10)
+
+                Case Color.Silver
+                    mChexBox.BackColor = Color.Silver
+                    mPanel.BackColor = Color.Gainsboro
+                    mChexBox.Padding = New Padding(200, 10, 10, 10)
+            End Select
+
+
+        End If
+    End Sub
+
+    Private Sub mPanel_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles mPanel.ControlAdded
+        ResizeControl()
+    End Sub
+
+    Private Sub mPanel_ControlRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles mPanel.ControlRemoved
+        ResizeControl()
+    End Sub
+
+    Private Sub JpLevelControl_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
+        mChexBox.Text = Me.Text
+    End Sub
+End Class
