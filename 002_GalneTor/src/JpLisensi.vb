@@ -138,7 +138,7 @@ Public Class JpLisensi
             Else
                 Lisensi.Status = "AKTIF"
             End If
-            If .GetDatatable("select count(*) from tbprofil", True)(0)(0) > 0 Then
+            If .GetDatatable("select count(*) from tbprofil", True).Rows(0)(0) > 0 Then
                 FirstUse = False
             End If
             Lisensi.Run()

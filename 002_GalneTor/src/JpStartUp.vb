@@ -203,7 +203,7 @@ Public Class JpStartUp
                 If .Connect(False) Then
                     With JpServer.dblisensi
                         Dim dr As DataRow = .GetDatatable(
-                            "select * from tblisensi", True)(0)
+                            "select * from tblisensi", True).Rows(0)
                         Dim day As Long =
                             DateDiff(DateInterval.Day,
                                      CDate(dr("tanggal_install")), Today)
