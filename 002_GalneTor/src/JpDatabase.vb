@@ -44,11 +44,9 @@ Public Class JpDatabase
         End Try
         Try
             'RESET CONNECTION
-            Dim Configstr As String = "SERVER=" & Server & ";" _
-                                       & "USER ID=" & JpGenerator.BacaKode(JpServer.UserMysql) & ";" _
-                                       & "PASSWORD=" & JpGenerator.BacaKode(JpServer.PasswordMysql) & ";" _
-                                       & "PORT=" & Port & ";" _
-     & "Allow User Variables=True"
+            Dim Configstr As String = New MySqlConnectionStringBuilder("Allow User Variables=True") With {
+                .Server = Server, .UserID = JpGenerator.BacaKode(JpServer.UserMysql),
+                .Password = JpGenerator.BacaKode(JpServer.PasswordMysql), .Port = Port}.ConnectionString
 
             Dim c As New MySqlConnection(Configstr)
             c.Open()
@@ -64,11 +62,8 @@ Public Class JpDatabase
     End Function
     Public Function Connect(Optional ByVal Prompt As Boolean = True) As Boolean
         Dim intErrCode As Integer = 0, ConnectionString As String, ErrCode As Integer = 2
-        ConnectionString = "SERVER=" & Server & ";" _
-                               & "USER ID=" & UserID & ";" _
-                               & "PASSWORD=" & Password & ";" _
-                               & "PORT=" & Port & ";" _
-                               & "Allow User Variables=True"
+        ConnectionString = New MySqlConnectionStringBuilder("Allow User Variables=True") With {
+            .Server = Server, .UserID = UserID, .Password = Password, .Port = Port}.ConnectionString
 
         Try
             If Connection.State = ConnectionState.Open Then Connection.Close()
