@@ -12,7 +12,7 @@ Public Class JpIntTextbox : Inherits TextBox
                 If e.KeyChar <> "-" And e.KeyChar <> "," Then  'accept minus
                     e.Handled = True        'not a number reject input
                 Else
-                    If Len(Me.Text) <> Len(Replace(Me.Text, "-", "")) Then
+                    If e.KeyChar = "-" And Len(Me.Text) <> Len(Replace(Me.Text, "-", "")) Then
                         Me.Text = Replace(Me.Text, "-", "")            'but only one
                         e.Handled = True
                     ElseIf e.KeyChar = "," Then

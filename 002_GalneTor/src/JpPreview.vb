@@ -77,6 +77,9 @@ Public Class JpPreview
         p.Document = Preview.Document
 
         If p.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        ' Mono's preview leaves its own controller on the document; without this the pages go
+        ' back into the preview instead of to the printer.
+        p.Document.PrintController = New StandardPrintController
         p.Document.Print()
     End Sub
 
