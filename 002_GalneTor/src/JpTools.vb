@@ -14,7 +14,8 @@ Public Class JpTools
             .Dock = DockStyle.Left
         End With
         With title
-            .AutoSize = True
+            .AutoSize = False
+            .Width = .PreferredWidth
             .TextAlign = ContentAlignment.MiddleLeft
             .Dock = DockStyle.Left
         End With
