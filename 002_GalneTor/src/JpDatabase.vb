@@ -184,7 +184,7 @@ Public Class JpDatabase
             End If
         End If
         If Advanced = False Then
-            Value = "'" & CheckString(Value) & "'"
+            Value = "'" & Replace(Value, "'", "''") & "'"
         Else
             If Value.Contains(",") Then
                 If Value.Contains("+") Or Value.Contains("-") Or Value.Contains("*") Or Value.Contains("/") Then
@@ -357,7 +357,7 @@ Public Class JpDatabase
         'SELECT * FROM TABLE1 UNITED TABLE2 ON ON TABLE2.FK=TABLE1.FK
         Dim DLG As New SaveFileDialog With {.FileName = FNAME, .Filter = "CSV File(*.csv)|*.csv|All files (*.*)|*.*"}
         If DLG.ShowDialog = DialogResult.Cancel Then Return False
-        Query &= " INTO OUTFILE '" & CheckString(DLG.FileName) & "' FIELDS ENCLOSED BY '""' TERMINATED BY ';' ESCAPED BY '""' LINES TERMINATED BY '\r\n';"
+        Query &= " INTO OUTFILE '" & CheckString(DLG.FileName) & "' FIELDS ENCLOSED BY '""' TERMINATED BY ';' ESCAPED BY '\\' LINES TERMINATED BY '\r\n';"
         Return Execute(Query, False)
     End Function
 
