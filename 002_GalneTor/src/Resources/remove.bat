@@ -1,0 +1,3 @@
+@echo off
+net stop {0}
+sc delete {0}

@@ -1,0 +1,91 @@
+''' <summary>
+''' The example's main form: company databases, the administrator's login, one setting of its own
+''' and the library's screens, with the library's status bar.
+''' </summary>
+Public Class frmMain
+    Inherits Form
+    ' The stand-in server's port: JPDB_PORT as for the tests, else MySQL's own.
+    Friend Shared ReadOnly Port As String = If(Environment.GetEnvironmentVariable("JPDB_PORT"), "3306")
+    Friend Shared db As New JpDatabase With {.Port = Port, .UserID = "contoh", .Password = "contoh123"}
+
+    Friend cbDatabase As New ComboBox With {.Width = 200}
+    Friend WithEvents bPilih As New Button With {.Text = "Pilih"}, bHapus As New Button With {.Text = "Hapus"}
+    Friend tUser As New TextBox, tPassword As New TextBox With {.PasswordChar = "*"c}
+    Friend WithEvents bMasuk As New Button With {.Text = "Masuk"}
+    Friend tJudul As New TextBox With {.Width = 200}
+    Friend WithEvents bSimpan As New Button With {.Text = "Simpan"}
+    Friend WithEvents bLevel As New Button With {.Text = "Level", .Width = 100}, bAdmin As New Button With {.Text = "Data Admin", .Width = 100},
+        bKoneksi As New Button With {.Text = "Koneksi", .Width = 100}
+    Friend lInfo As New Label With {.AutoSize = True}
+
+    Public Sub New()
+        ClientSize = New Size(560, 300)
+        Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .Padding = New Padding(8)}
+        flow.Controls.AddRange(New Control() {
+            Baris("Database", cbDatabase, bPilih, bHapus), Baris("Username", tUser), Baris("Password", tPassword, bMasuk),
+            Baris("Judul", tJudul, bSimpan), Baris("", bLevel, bAdmin, bKoneksi), lInfo})
+        Controls.Add(flow)
+        Controls.Add(New InfoStatusBar)
+    End Sub
+
+    Private Function Baris(ByVal judul As String, ByVal ParamArray c() As Control) As Control
+        Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+        p.Controls.Add(New Label With {.Text = judul, .Width = 80, .TextAlign = ContentAlignment.MiddleLeft})
+        p.Controls.AddRange(c)
+        Return p
+    End Function
+
+    ''' <summary>
+    ''' The example's own start-up step (JpMethod), run by the library before this form is shown.
+    ''' </summary>
+    Friend Sub Mulai(ByVal o As Object)
+        lInfo.Text = "Dimulai " & Format(Now, "HH:mm:ss")
+    End Sub
+
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        JpServer.ShowDatabases(db, cbDatabase)
+        tJudul.Text = JpSetting.Settings("judul")
+    End Sub
+
+    Private Sub bPilih_Click(sender As Object, e As EventArgs) Handles bPilih.Click
+        JpServer.SelectDatabase(cbDatabase.Text, db, Me)
+        JpServer.ShowDatabases(db, cbDatabase)
+    End Sub
+
+    Private Sub bHapus_Click(sender As Object, e As EventArgs) Handles bHapus.Click
+        JpServer.DeleteDb(db, cbDatabase, Me)
+    End Sub
+
+    Private Sub bMasuk_Click(sender As Object, e As EventArgs) Handles bMasuk.Click
+        If JpServer.SubmitAdmin(tUser, tPassword, db) Then lInfo.Text = "Masuk sebagai " & JpLog.Log("username") & " (" & JpLog.Log("level") & ")"
+    End Sub
+
+    Private Sub bSimpan_Click(sender As Object, e As EventArgs) Handles bSimpan.Click
+        JpSetting.Settings("judul") = tJudul.Text
+    End Sub
+
+    Private Sub bLevel_Click(sender As Object, e As EventArgs) Handles bLevel.Click
+        JpLevel.GetFormLevel().ShowDialog(Me)
+    End Sub
+
+    Private Sub bKoneksi_Click(sender As Object, e As EventArgs) Handles bKoneksi.Click
+        JpConfig.Config(db).ShowDialog(Me)
+    End Sub
+
+    ''' <summary>
+    ''' A list screen of tbadmin with its input form.
+    ''' </summary>
+    Private Sub bAdmin_Click(sender As Object, e As EventArgs) Handles bAdmin.Click
+        Dim input As New JpDataInput(db, "tbadmin",
+            JpDataItem.CreateItem("username", JpDataItem.JpJenisItem.StringData, True, JpDataItem.JpUnique.Unique, "", True, ""),
+            JpDataItem.CreateItem("password", JpDataItem.JpJenisItem.StringData, True, JpDataItem.JpUnique.NoUnique, "", False, ""),
+            JpDataItem.CreateItem("level", JpDataItem.JpJenisItem.StringData, True, JpDataItem.JpUnique.NoUnique, "", False, ""))
+        Dim show As JpDataShow = Nothing
+        Dim tampil As Action = Sub() show.Datasource("select username, level from tbadmin")
+        show = New JpDataShow(db, tampil, Sub() show.Filter("username like '%{0}%'"),
+                              Sub() input.ShowAdd(Me, "Tambah Admin", tampil),
+                              Sub() input.ShowEdit(Me, "Edit Admin", show.getDatagridview, "username", tampil),
+                              Sub() input.Delete(show.getDatagridview, "username", "username", Sub(c) tampil()))
+        JpTools.ShowForm(show, Me)
+    End Sub
+End Class
