@@ -2,14 +2,15 @@ Imports GalneTor
 
 ''' <summary>
 ''' Answers the modal dialogs the code opens, one reply each in turn: a file dialog gets the file
-''' name and its Save/Open button, a message box the button named. Captions seen are kept.
+''' name and its Save/Open button, a message box the button named. Each one seen is kept as
+''' "caption: message".
 ''' </summary>
 Friend Class Dialogs
     Implements IDisposable
     Private ReadOnly Replies As New Queue(Of String)
     Private WithEvents Clock As New Timer With {.Interval = 250}
     Private Ticks As Integer
-    Friend ReadOnly Captions As New List(Of String)
+    Friend ReadOnly Seen As New List(Of String)
 
     Sub New(ParamArray replies() As String)
         For Each r In replies
@@ -21,14 +22,17 @@ Friend Class Dialogs
     Private Sub Clock_Tick(sender As Object, e As EventArgs) Handles Clock.Tick
         Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal)
         ' Mono's file dialog hangs when it closes while still drawing the folder's thumbnails.
+        ' One left open with no reply waiting is cancelled after 10 s rather than hanging the test.
         Ticks = If(f Is Nothing, 0, Ticks + 1)
-        If Ticks < 4 OrElse Replies.Count = 0 Then Return
+        If Ticks < If(Replies.Count = 0, 40, 6) Then Return
         Ticks = 0
-        Captions.Add(f.Text)
-        Dim reply = Replies.Dequeue
+        Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Seen.Add(f.Text & ": " & If(text Is Nothing, "", text.GetValue(f)))
+        Dim reply = If(Replies.Count = 0, "Cancel", Replies.Dequeue)
         Dim name = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-        If name IsNot Nothing Then name.Text = reply
-        Dim b = f.Controls.OfType(Of Button).First(Function(x) If(name Is Nothing, x.Text.Replace("&", "") = reply, x.Text = "Save" Or x.Text = "Open"))
+        If name IsNot Nothing And reply <> "Cancel" Then name.Text = reply : reply = "Save Open"
+        Dim buttons = f.Controls.OfType(Of Button).ToList
+        Dim b = If(buttons.FirstOrDefault(Function(x) reply.Contains(x.Text.Replace("&", ""))), buttons(0))
         f.BeginInvoke(New Action(AddressOf b.PerformClick))
     End Sub
 
@@ -101,7 +105,7 @@ Public Class DatabaseTests
         db.Execute("insert into tbcsv values ('X','lain',1)", True, True, False)
         Using d As New Dialogs(file, "Yes")
             Assert.True(db.ImportCSV("tbcsv"))
-            Assert.Equal("Impor Data", d.Captions(1))
+            Assert.Equal("Impor Data: Ganti Data ?", d.Seen(1))
         End Using
         Assert.Equal(before, Rows("select * from tbcsv"))
     End Sub
@@ -130,7 +134,7 @@ Public Class DatabaseTests
         Assert.False(db.CheckID("tbdup", "kode", "K1", "nama", "satu", "nama"))
         Using d As New Dialogs("OK")
             Assert.True(db.CheckID("tbdup", "kode", "K2", "nama", "satu", "nama"))
-            Assert.Equal("Duplikat kode", d.Captions(0))
+            Assert.Equal("Duplikat kode: K2 telah dipakai dua", d.Seen(0))
         End Using
     End Sub
 
@@ -151,6 +155,92 @@ Public Class DatabaseTests
         Assert.Equal("1|2", Rows("select * from a"))
     End Sub
 
+    ''' <summary>The program's own account on its database, as the caller's JpDatabase holds it.</summary>
+    Private Function AppDatabase() As JpDatabase
+        For Each host In {"localhost", "%"}
+            db.Execute("create user if not exists 'jpapp'@'" & host & "' identified by 'rahasia';grant all on jp_data.* to 'jpapp'@'" & host & "'", True, False, False)
+        Next
+        ' The start-up's JpServer.GetDir sets these from the shell's %homedrive%.
+        JpServer.SystemFolderDir = "C:"
+        JpServer.MySqlBinDir = "C:\appjp\db\bin"
+        Return New JpDatabase With {.Port = TestServer.Port, .UserID = "jpapp", .Password = "rahasia", .Database = "jp_data"}
+    End Function
+
+    Private Function WaitRows(query As String, want As String) As String
+        For i = 1 To 50
+            If Rows(query) = want Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Return Rows(query)
+    End Function
+
+    <Fact>
+    Sub ExportThenRestoreDatabase()
+        db.Execute("create or replace table tbsimpan (id int, nama varchar(9))", True, True, False)
+        db.Execute("insert into tbsimpan values (1,'satu'),(2,'dua')", True, True, False)
+        Dim app = AppDatabase()
+        Dim file = TempFile(".sql")
+        Using New Dialogs(file)
+            app.ExportDatabase()
+        End Using
+        For i = 1 To 50
+            If IO.File.Exists(file) AndAlso IO.File.ReadAllText(file).Contains("Dump completed") Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        db.Execute("delete from tbsimpan", True, True, False)
+        Using d As New Dialogs(file, "OK")
+            app.Restore("jp_data")
+            Assert.Equal("Impor Database: Database berhasil diimpor", d.Seen(1))
+        End Using
+        Assert.Equal("1,satu|2,dua", WaitRows("select * from tbsimpan", "1,satu|2,dua"))
+    End Sub
+
+    <Fact>
+    Sub BackUpWritesDumpInDatedFolder()
+        db.Execute("create or replace table tbcadang (id int)", True, True, False)
+        Dim folder = "c:/BACKUP DATA/jp_uji" ' where Mono puts the program's c:\BACKUP DATA\jp_uji
+        AppDatabase().BackUp("jp_uji")
+        Dim files = {""}
+        For i = 1 To 50
+            files = IO.Directory.GetFiles(folder, "*.sql", IO.SearchOption.AllDirectories)
+            If files.Length = 1 AndAlso IO.File.ReadAllText(files(0)).Contains("Dump completed") Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Dim file = Assert.Single(files)
+        Dim dump = IO.File.ReadAllText(file)
+        IO.Directory.Delete(folder, True)
+        Assert.Matches("jp_uji/\d{4}/\w+/\d\d_\w+/\d{4}(_\d\d){5}\.sql$", file)
+        Assert.Contains("CREATE TABLE `tbcadang`", dump)
+    End Sub
+
+    <Fact>
+    Sub CreateDatabaseGrantsTheAppUser()
+        Dim app = AppDatabase()
+        Dim keep = JpStartUp.mDatabaseProperty
+        JpStartUp.mDatabaseProperty = New JpDatabaseProperty With {.UserMysql = "jpapp", .PasswordMysql = "rahasia"}
+        db.Execute("drop database if exists jp_baru", True, False, False)
+        Try
+            Assert.True(db.CreateDatabase("jp_baru"))
+        Finally
+            JpStartUp.mDatabaseProperty = keep
+        End Try
+        app.Database = "jp_baru"
+        Assert.True(app.Execute("create table tbbaru (id int)", True, True, False))
+    End Sub
+
+    <Fact>
+    Sub RestoreRefusesFileWithoutMark()
+        db.Execute("create or replace table tbtolak (id int)", True, True, False)
+        Dim file = TempFile(".sql")
+        IO.File.WriteAllText(file, "insert into tbtolak values (1);")
+        Using d As New Dialogs(file, "OK")
+            AppDatabase().Restore("jp_data")
+            Assert.StartsWith("Impor Database: File salah!", d.Seen(1))
+        End Using
+        Threading.Thread.Sleep(500)
+        Assert.Equal("", Rows("select * from tbtolak"))
+    End Sub
+
     <Fact>
     Sub ErrorsGiveFalseAndEmptyTable()
         Assert.Equal(0, db.GetDatatable("select * from tbtidakada", False).Columns.Count)
@@ -158,7 +248,7 @@ Public Class DatabaseTests
         Assert.False(db.Connect(False))
         Using d As New Dialogs("OK")
             Assert.False(db.Connect())
-            Assert.Equal("Kesalahan", d.Captions(0))
+            Assert.Matches("^Kesalahan: .*Access denied", d.Seen(0))
         End Using
     End Sub
 End Class
