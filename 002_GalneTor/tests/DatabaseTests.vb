@@ -199,6 +199,7 @@ Public Class DatabaseTests
     Sub BackUpWritesDumpInDatedFolder()
         db.Execute("create or replace table tbcadang (id int)", True, True, False)
         Dim folder = "c:/BACKUP DATA/jp_uji" ' where Mono puts the program's c:\BACKUP DATA\jp_uji
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
         AppDatabase().BackUp("jp_uji")
         Dim files = {""}
         For i = 1 To 50
