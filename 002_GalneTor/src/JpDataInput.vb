@@ -164,6 +164,9 @@ Public Class JpDataInput
                 .Padding = New Padding(0, 15, 15, 0)
                 .AutoSize = True
                 .FlowDirection = Windows.Forms.FlowDirection.RightToLeft
+                ' One box a row (200 wide, margins and padding), as Windows' docking lays it out; Mono's
+                ' docking would put them all in one row.
+                .MaximumSize = New Size(221, 0)
                 .BringToFront()
             End With
 
@@ -364,6 +367,18 @@ Public Class JpDataInput
 
                 End If
             End With
+            ' Mono draws a label taller than its box and may start the boxes higher than the padding
+            ' says: each label takes the height of its box's row, level with it (the boxes are flp2's
+            ' controls other than buttons, in the labels' order).
+            Dim boxes = flp2.Controls.Cast(Of Control).Where(Function(c) Not TypeOf c Is Button).ToArray
+            For b = 0 To flp1.Controls.Count - 1
+                If b = 0 Then flp1.Padding = New Padding(10, boxes(0).Top - boxes(0).Margin.Top, 5, 0)
+                With flp1.Controls(b)
+                    .AutoSize = False
+                    .Padding = New Padding(0, 3, 0, 0)
+                    .Height = boxes(b).Height + boxes(b).Margin.Vertical
+                End With
+            Next
             .Width = flp1.Width + flp2.Width
             .Height = Button2.Top + 70
         End With
@@ -550,6 +565,8 @@ Public Class JpDataInput
                         DataBaru.Add(ctrl.Text, item.NamaItem)
                     End If
                 ElseIf item.KelasItem = JpDataItem.JpKelasItem.ItemID Then
+                    ' An edited row keeps its id.
+                    If IsEdit Then Continue For
                     Dim itm As JpItemID = item.Items
                     Dim value As String
                     value = itm.GetID(Database, Table, item.NamaItem)

@@ -212,6 +212,17 @@ Public Class JpDataShow
         Return
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid never raises CellContextMenuStripNeeded, so a right click on a cell raises it
+    ''' here and shows the menu it hands back at the pointer, as Windows' grid does.
+    ''' </summary>
+    Private Sub Dgv_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles Dgv.CellMouseDown
+        If e.Button <> MouseButtons.Right Then Return
+        Dim args As New DataGridViewCellContextMenuStripNeededEventArgs(e.ColumnIndex, e.RowIndex)
+        Dgv_CellContextMenuStripNeeded(sender, args)
+        If args.ContextMenuStrip IsNot Nothing Then args.ContextMenuStrip.Show(Cursor.Position)
+    End Sub
+
     Private Sub Dgv_CellMouseDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles Dgv.CellMouseDoubleClick
         bEdit.PerformClick()
     End Sub

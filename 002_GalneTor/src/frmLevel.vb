@@ -71,15 +71,16 @@ Class frmLevel
 
         For Each ims As JpLevelMenu In RootMenu
             pnl.Controls.Add(New JpLevelControl(pLevel))
-            With DirectCast(pnl.Controls.Item(pnl.Controls.Count - 1), JpLevelControl)
+            ' A JpLevelControl brings itself to the front, index 0, when it is added.
+            With DirectCast(pnl.Controls.Item(0), JpLevelControl)
                 .NamaMenu = ims.NamaMenu
                 .Text = StrConv(Replace(ims.NamaMenu, "_", " "), VbStrConv.ProperCase)
                 .ChildName = ims.Parent
             End With
             ' Keys are menu names; adding a duplicate name to the Collection throws.
-            MenuList.Add(DirectCast(pnl.Controls.Item(pnl.Controls.Count - 1), JpLevelControl), ims.NamaMenu)
+            MenuList.Add(DirectCast(pnl.Controls.Item(0), JpLevelControl), ims.NamaMenu)
 
-            AddChild(DirectCast(pnl.Controls.Item(pnl.Controls.Count - 1), JpLevelControl))
+            AddChild(DirectCast(pnl.Controls.Item(0), JpLevelControl))
         Next
 
         pnl.ResumeLayout()
@@ -89,7 +90,7 @@ Class frmLevel
         For Each ims As JpLevelMenu In ArrMenu
             If ims.Parent = mParent.NamaMenu Then
                 mParent.Child.Controls.Add(New JpLevelControl(pLevel))
-                With DirectCast(mParent.Child.Controls.Item(mParent.Child.Controls.Count - 1), JpLevelControl)
+                With DirectCast(mParent.Child.Controls.Item(0), JpLevelControl)
                     .MenuParent = mParent
                     .NamaMenu = ims.NamaMenu
                     ' The parent prefix is stripped, so "master_data_barang" under "master_data"
@@ -97,11 +98,11 @@ Class frmLevel
                     .Text = StrConv(Replace(Replace(ims.NamaMenu, ims.Parent + "_", ""), "_", " "), VbStrConv.ProperCase)
                     .ChildName = ims.Parent
                 End With
-                MenuList.Add(DirectCast(mParent.Child.Controls.Item(mParent.Child.Controls.Count - 1), JpLevelControl), ims.NamaMenu)
+                MenuList.Add(DirectCast(mParent.Child.Controls.Item(0), JpLevelControl), ims.NamaMenu)
                 ' Children are built depth-first, and ResizeControl runs after a control's own
                 ' children exist.
-                AddChild(DirectCast(mParent.Child.Controls.Item(mParent.Child.Controls.Count - 1), JpLevelControl))
-                DirectCast(mParent.Child.Controls.Item(mParent.Child.Controls.Count - 1), JpLevelControl).ResizeControl()
+                AddChild(DirectCast(mParent.Child.Controls.Item(0), JpLevelControl))
+                DirectCast(mParent.Child.Controls.Item(0), JpLevelControl).ResizeControl()
             End If
         Next
 
@@ -147,6 +148,8 @@ Class frmLevel
             Next
             dblevel.Execute(String.Format("update _tbmenu set nilai='{0}' where nama_menu='{1}'", String.Join(";", s.ToArray), jlvl.NamaMenu), True, True, True, Nothing)
         Next
+        ' JpLevel.Levels answers from the saved values.
+        ReloadLevel()
 
         MsgBox("Perubahan berhasil disimpan", MsgBoxStyle.Information, "Simpan Level")
         tampil()
