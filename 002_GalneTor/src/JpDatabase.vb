@@ -251,7 +251,7 @@ Public Class JpDatabase
                             With JpLisensi.Lisensi
                                 'INI MASIH TRIAL MENJAWAB APAKAH SUDAH HABIS MASA TRIAL-NYA ? 
 
-                                If .MasaAktif - .SisaTrial = .MasaAktif Then 'the Trial Expired
+                                If .MasaAktif - .SisaTrial >= .MasaAktif Then 'the Trial Expired
 
                                     If Prompt Then MsgBox("Data gagal disimpan, silahkan lakukan aktifasi produk! ", MsgBoxStyle.Exclamation, "Masa trial sudah habis")
                                     Return False

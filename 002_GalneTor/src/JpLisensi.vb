@@ -43,6 +43,12 @@ Public Class JpLisensi
 
         Public Sub Run()
             timer.Interval = 1000
+            ' SetLisensi runs on a background thread; the timer is enabled on the splash's thread
+            ' so that it ticks there.
+            If pStartUp IsNot Nothing AndAlso pStartUp.InvokeRequired Then
+                pStartUp.Invoke(New MethodInvoker(AddressOf Run))
+                Exit Sub
+            End If
             timer.Enabled = True
         End Sub
 
@@ -55,7 +61,7 @@ Public Class JpLisensi
             With Lisensi
                 Dim str As String
                 If .Status <> "AKTIF" Then
-                    If (.MasaAktif - .SisaTrial()) = .MasaAktif Then
+                    If (.MasaAktif - .SisaTrial()) >= .MasaAktif Then
                         str = "Versi Trial - Masa Aktif Habis. Aplikasi Dikunci!"
                     ElseIf (.SisaTrial - .MasaAktif) > 0 Then
                         str = "Versi Trial - Tanggal Telah Dimundurkan " & (.SisaTrial - .MasaAktif) & " Hari. Aplikasi Dikunci!"
