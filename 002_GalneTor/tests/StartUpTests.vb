@@ -5,6 +5,18 @@ Imports GalneTor
 ''' example program joins them.
 ''' </summary>
 Public Class StartUpTests
+    Implements IDisposable
+
+    ''' <summary>
+    ''' A dialog none of these tests expects is closed (and its caption marked) instead of blocking.
+    ''' </summary>
+    Public Sub New()
+        Answer()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        StopAnswering()
+    End Sub
 
     <Fact>
     Public Sub G1_StartBringsUpTheStoppedServerAndShowsTheNextForm_ASecondStartFindsItRunning()

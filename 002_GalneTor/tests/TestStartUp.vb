@@ -28,7 +28,6 @@ Friend Module TestStartUp
             .Level = New JpLevel With {.List = New JpLevelList(New JpLevelItem("Administrator", "Semua menu", 0)),
                                        .ListMenu = New JpLevelListMenu(New JpLevelMenu("Data", "root", "1"))},
             .Method = New JpMethod(New JpMethodInfo(Sub(o) nextForm.Tag = "langkah uji", "Langkah uji"))}
-        Answer()
         JpClass.StartUp(splash, nextForm, True, jc)
         splash.Show()
         Wait(Function() nextForm.Visible)
@@ -69,6 +68,10 @@ Friend Module TestStartUp
         TestStartUp.Answers = New Queue(Of Object)(answers)
         Captions.Clear()
         Answerer.Start()
+    End Sub
+
+    Friend Sub StopAnswering()
+        Answerer.Stop()
     End Sub
 
     Private Sub Answerer_Tick(sender As Object, e As EventArgs) Handles Answerer.Tick
