@@ -47,10 +47,6 @@ Friend Module TestStartUp
         Loop
     End Sub
 
-    Friend Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
     Friend Sub Click(ByVal f As Form, ByVal text As String)
         AllControls(f).OfType(Of Button).First(Function(b) b.Text = text).PerformClick()
     End Sub
