@@ -20,6 +20,7 @@ Public Class frmMain
 
     Public Sub New()
         ClientSize = New Size(560, 300)
+        StartPosition = FormStartPosition.CenterScreen
         Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .Padding = New Padding(8)}
         flow.Controls.AddRange(New Control() {
             Baris("Database", cbDatabase, bPilih, bHapus), Baris("Username", tUser), Baris("Password", tPassword, bMasuk),
@@ -86,6 +87,7 @@ Public Class frmMain
                               Sub() input.ShowAdd(Me, "Tambah Admin", tampil),
                               Sub() input.ShowEdit(Me, "Edit Admin", show.getDatagridview, "username", tampil),
                               Sub() input.Delete(show.getDatagridview, "username", "username", Sub(c) tampil()))
+        show.Text = "Data Admin"
         JpTools.ShowForm(show, Me)
     End Sub
 End Class
