@@ -17,16 +17,16 @@ Public Class frmMain
     Friend WithEvents bLevel As New Button With {.Text = "Level", .Width = 100}, bAdmin As New Button With {.Text = "Data Admin", .Width = 100},
         bKoneksi As New Button With {.Text = "Koneksi", .Width = 100}
     Friend lInfo As New Label With {.AutoSize = True}
+    Friend disp As New Panel With {.Dock = DockStyle.Fill}
 
     Public Sub New()
-        ClientSize = New Size(560, 300)
+        ClientSize = New Size(800, 600)
         StartPosition = FormStartPosition.CenterScreen
-        Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .Padding = New Padding(8)}
+        Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True, .FlowDirection = FlowDirection.TopDown, .Padding = New Padding(8)}
         flow.Controls.AddRange(New Control() {
             Baris("Database", cbDatabase, bPilih, bHapus), Baris("Username", tUser), Baris("Password", tPassword, bMasuk),
             Baris("Judul", tJudul, bSimpan), Baris("", bLevel, bAdmin, bKoneksi), lInfo})
-        Controls.Add(flow)
-        Controls.Add(New InfoStatusBar)
+        Controls.AddRange(New Control() {disp, flow, New InfoStatusBar})
     End Sub
 
     Private Function Baris(ByVal judul As String, ByVal ParamArray c() As Control) As Control
@@ -74,20 +74,26 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' A list screen of tbadmin with its input form.
+    ''' The input form of tbadmin, made anew for each use since a closed form is disposed.
+    ''' </summary>
+    Private Function diAdmin() As JpDataInput
+        Return New JpDataInput(db, "tbadmin",
+            JpDataItem.CreateItem("username", JpDataItem.JpJenisItem.StringData, True, JpDataItem.JpUnique.Unique, "", True, ""),
+            JpDataItem.CreateItem("password", New JpPasswordData With {.ReType = True, .MinLength = 4}, ComboBoxStyle.Simple, True, JpDataItem.JpUnique.NoUnique, "", False, Nothing),
+            JpDataItem.CreateItem("level", New JpDistinctCollection, ComboBoxStyle.DropDown, True, JpDataItem.JpUnique.NoUnique, "", False, Nothing))
+    End Function
+
+    ''' <summary>
+    ''' A list screen of tbadmin with its input form, opened inside this form, whose keys it takes.
     ''' </summary>
     Private Sub bAdmin_Click(sender As Object, e As EventArgs) Handles bAdmin.Click
-        Dim input As New JpDataInput(db, "tbadmin",
-            JpDataItem.CreateItem("username", JpDataItem.JpJenisItem.StringData, True, JpDataItem.JpUnique.Unique, "", True, ""),
-            JpDataItem.CreateItem("password", JpDataItem.JpJenisItem.StringData, True, JpDataItem.JpUnique.NoUnique, "", False, ""),
-            JpDataItem.CreateItem("level", JpDataItem.JpJenisItem.StringData, True, JpDataItem.JpUnique.NoUnique, "", False, ""))
         Dim show As JpDataShow = Nothing
-        Dim tampil As Action = Sub() show.Datasource("select username, level from tbadmin")
+        Dim tampil As Action = Sub() show.Datasource("select username, password, level from tbadmin").Columns("password").Visible = False
         show = New JpDataShow(db, tampil, Sub() show.Filter("username like '%{0}%'"),
-                              Sub() input.ShowAdd(Me, "Tambah Admin", tampil),
-                              Sub() input.ShowEdit(Me, "Edit Admin", show.getDatagridview, "username", tampil),
-                              Sub() input.Delete(show.getDatagridview, "username", "username", Sub(c) tampil()))
+                              Sub() diAdmin().ShowAdd(Me, "Tambah Admin", tampil),
+                              Sub() diAdmin().ShowEdit(Me, "Edit Admin", show.getDatagridview, "username", tampil),
+                              Sub() diAdmin().Delete(show.getDatagridview, "username", "username", Sub(c) tampil()))
         show.Text = "Data Admin"
-        JpTools.ShowForm(show, Me)
+        JpTools.BukaForm(disp, show, True, False)
     End Sub
 End Class
