@@ -122,20 +122,38 @@ Public Class CetakJobTests
         Forms.frmMain.Close()
     End Sub
 
+    ' A new start of the program: config.bin not read yet.
+    Private Sub Restart()
+        Dim f = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        GetType(JpConfig).GetField("Konfig", f).SetValue(Nothing, New JpConfig)
+        GetType(JpConfig).GetField("HasLoad", f).SetValue(Nothing, False)
+    End Sub
+
     <Fact>
     Sub Settings_ComeBackAfterRestart()
+        ' The first start, in a folder with no config.bin.
+        IO.File.Delete("config.bin")
+        Restart()
         Forms.frmMain.Show()
+        Forms.frmMain.Button3.PerformClick()
+        Dim d = Forms.frmCetakTulisanDinamis
+        d.rtc.Text = "ANA"
+        ' Leaving the list writes config.bin (Mono raises no Leave here for a focus moved in code).
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.rtc, {EventArgs.Empty})
+        Forms.frmMain.Button2.PerformClick()    ' and Cetak Tulisan reads it
         Seting1.JumlahKolom = 4
         Seting3.JumlahBaris = 7
+        CType(d.pg2.SelectedObject, frmCetakTulisanDinamis.clsTeks).Color = Color.Blue
         Forms.frmMain.Close()           ' writes config.bin
 
         ' A restart: config.bin is read again and the screens show what it holds.
-        GetType(JpConfig).GetField("HasLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, False)
+        Restart()
         Dim old = Seting1
         Forms.frmMain.Show()
         Assert.NotSame(old, Seting1)
         Assert.Equal(4, Seting1.JumlahKolom)
         Assert.Equal(7, Seting3.JumlahBaris)
+        Assert.Equal({"ANA", Color.Blue.Name}, {JpConfig.Config("list"), JpConfig.Config("teks").Color.Name})
         Assert.Same(Seting1, Forms.frmCetakGambar.pg.SelectedObject)
         Forms.frmMain.Close()
     End Sub

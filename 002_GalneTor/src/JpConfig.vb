@@ -32,6 +32,7 @@ Imports System.IO
             End If
         End Get
         Set(ByVal value As Object)
+            LoadBin()
             If Konfig.ListKey.Contains(configName.ToLower) Then
                 Konfig.ListObject(Konfig.ListKey.IndexOf(configName.ToLower)) = value
             Else
@@ -48,6 +49,7 @@ Imports System.IO
 
     Public Shared WriteOnly Property NewConfig(ByVal configName As String) As Object
         Set(ByVal value As Object)
+            LoadBin()
             If Not Konfig.ListKey.Contains(configName.ToLower) Then
                 Konfig.ListKey.Add(configName.ToLower)
                 Konfig.ListObject.Add(value)
@@ -67,11 +69,11 @@ Imports System.IO
     Private Shared Sub LoadBin()
         Try
             If HasLoad Then Exit Sub
+            HasLoad = True
             Dim formatter As New BinaryFormatter
             Dim SerializationStream As Stream = New FileStream("config.bin", FileMode.Open, FileAccess.Read, FileShare.None)
             Konfig = CType(formatter.Deserialize(SerializationStream), JpConfig)
             SerializationStream.Close()
-            HasLoad = True
         Catch ex As Exception
 
         End Try

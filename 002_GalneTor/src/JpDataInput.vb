@@ -421,10 +421,10 @@ Public Class JpDataInput
                                 With adaptifItem
                                     .DataSource = Database.GetDatatable("select distinct(substring_index(substring_index(" & item.NamaItem & ",'|'," & idx & "),'|',-1) ) as kategori from " & Table, True)
                                     .DisplayMember = "kategori"
-                                    idx += 1
                                 End With
                             End If
                             obj.Text = ""
+                            idx += 1
                         End If
                     Next
                 Else : ctrl.Text = ""

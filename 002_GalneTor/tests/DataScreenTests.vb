@@ -149,6 +149,25 @@ Public Class DataScreenTests
     End Sub
 
     <Fact>
+    Sub DataInput_AdaptiveListPartOffersItsOwnValuesInAddAndAfterASave()
+        NewTable()
+        db.Execute("insert into tbuji (id, nama, ukuran) values (1, 'Budi', '12|Merah|Kayu')", True, True, False)
+        Dim owner As New Form
+        owner.Show()
+        Input().ShowAdd(owner, "Tambah Uji", Sub(c As Collection)
+                                             End Sub)
+        Dim f = OpenForm("Tambah Uji")
+        Dim bahan = Function() CType(Box(f, "Bahan"), ComboBox).Items.Cast(Of DataRowView).Select(Function(x) x(0).ToString)
+        Assert.Equal({"Kayu"}, bahan())
+        Fill(f, "Ani", "Bogor", "rahasia", "rahasia")
+        Box(f, "Bahan").Text = "Besi"
+        CType(Box(f, "Simpan"), Button).PerformClick()
+        Assert.Equal({"Kayu", "Besi"}, bahan())
+        f.Close()
+        owner.Close()
+    End Sub
+
+    <Fact>
     Sub DataShow_RoutesTheMainFormsKeysAndMenuToItsCallbacks()
         Dim main As New Host, old = JpStartUp.FrmMain
         JpStartUp.FrmMain = main
