@@ -44,21 +44,39 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Urutan(False, False)
         JpServer.ShowDatabases(db, cbDatabase)
         tJudul.Text = JpSetting.Settings("judul")
     End Sub
 
     Private Sub bPilih_Click(sender As Object, e As EventArgs) Handles bPilih.Click
         JpServer.SelectDatabase(cbDatabase.Text, db, Me)
+        Urutan(cbDatabase.Text <> "", False)
         JpServer.ShowDatabases(db, cbDatabase)
     End Sub
 
     Private Sub bHapus_Click(sender As Object, e As EventArgs) Handles bHapus.Click
+        Urutan(False, False)
         JpServer.DeleteDb(db, cbDatabase, Me)
     End Sub
 
     Private Sub bMasuk_Click(sender As Object, e As EventArgs) Handles bMasuk.Click
-        If JpServer.SubmitAdmin(tUser, tPassword, db) Then lInfo.Text = "Masuk sebagai " & JpLog.Log("username") & " (" & JpLog.Log("level") & ")"
+        If JpServer.SubmitAdmin(tUser, tPassword, db) Then lInfo.Text = "Masuk sebagai " & JpLog.Log("username") & " (" & JpLog.Log("level") & ")" : Urutan(True, True)
+    End Sub
+
+    ''' <summary>
+    ''' The library's order: Masuk on the database chosen with Pilih, then Level and Data Admin, until
+    ''' a later Pilih or Hapus undoes the login. Their input forms are closed then, and their screens
+    ''' hidden, which keeps them from the main form's keys.
+    ''' </summary>
+    Private Sub Urutan(ByVal dipilih As Boolean, ByVal masuk As Boolean)
+        bMasuk.Enabled = dipilih
+        bLevel.Enabled = masuk : bAdmin.Enabled = masuk
+        If masuk Then Return
+        For Each f In disp.Controls.OfType(Of Form).Concat({Me})
+            f.OwnedForms.ToList.ForEach(Sub(o) o.Close())
+            If f IsNot Me Then f.Hide()
+        Next
     End Sub
 
     Private Sub bSimpan_Click(sender As Object, e As EventArgs) Handles bSimpan.Click
@@ -66,7 +84,7 @@ Public Class frmMain
     End Sub
 
     Private Sub bLevel_Click(sender As Object, e As EventArgs) Handles bLevel.Click
-        JpLevel.GetFormLevel().ShowDialog(Me)
+        JpTools.BukaForm(disp, JpLevel.GetFormLevel(), True, False)
     End Sub
 
     Private Sub bKoneksi_Click(sender As Object, e As EventArgs) Handles bKoneksi.Click

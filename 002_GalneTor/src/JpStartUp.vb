@@ -254,8 +254,10 @@ Public Class JpStartUp
 
     ''' <summary>
     ''' The splash is only hidden, so closing the next form must end the application explicitly.
+    ''' The handler lets go of the form first, since Application.Exit closes it again.
     ''' </summary>
     Private Sub mNextForm_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles mNextForm.Closing
+        mNextForm = Nothing
         Application.Exit()
     End Sub
 

@@ -54,6 +54,16 @@ Public Class DataScreenTests
         Box(f, "Bahan").Text = "Kayu"
     End Sub
 
+    ' The add form over a new table holding the row given.
+    Private Function AddForm(ByVal owner As Form, ByVal insert As String) As Form
+        NewTable()
+        db.Execute(insert, True, True, False)
+        owner.Show()
+        Input().ShowAdd(owner, "Tambah Uji", Sub(c As Collection)
+                                             End Sub)
+        Return OpenForm("Tambah Uji")
+    End Function
+
     <Fact>
     Sub DataInput_AddsThenEditsThenDeletesARowOfEveryItemKind()
         NewTable()
@@ -105,13 +115,8 @@ Public Class DataScreenTests
 
     <Fact>
     Sub DataInput_RefusesEachBadEntryWithItsMessage()
-        NewTable()
-        db.Execute("insert into tbuji (id, kode, nama, kota) values (1, 'K0009', 'Budi', 'Bandung')", True, True, False)
         Dim owner As New Form
-        owner.Show()
-        Input().ShowAdd(owner, "Tambah Uji", Sub(c As Collection)
-                                                 End Sub)
-        Dim f = OpenForm("Tambah Uji")
+        Dim f = AddForm(owner, "insert into tbuji (id, kode, nama, kota) values (1, 'K0009', 'Budi', 'Bandung')")
         Dim refuse = Sub(expected As String(), answers As String())
                          Using m As New MsgBoxes(answers)
                              CType(Box(f, "Simpan"), Button).PerformClick()
@@ -150,13 +155,8 @@ Public Class DataScreenTests
 
     <Fact>
     Sub DataInput_AdaptiveListPartOffersItsOwnValuesInAddAndAfterASave()
-        NewTable()
-        db.Execute("insert into tbuji (id, nama, ukuran) values (1, 'Budi', '12|Merah|Kayu')", True, True, False)
         Dim owner As New Form
-        owner.Show()
-        Input().ShowAdd(owner, "Tambah Uji", Sub(c As Collection)
-                                             End Sub)
-        Dim f = OpenForm("Tambah Uji")
+        Dim f = AddForm(owner, "insert into tbuji (id, nama, ukuran) values (1, 'Budi', '12|Merah|Kayu')")
         Dim bahan = Function() CType(Box(f, "Bahan"), ComboBox).Items.Cast(Of DataRowView).Select(Function(x) x(0).ToString)
         Assert.Equal({"Kayu"}, bahan())
         Fill(f, "Ani", "Bogor", "rahasia", "rahasia")

@@ -29,6 +29,10 @@ Public Class StartUpTests
         Assert.True(second.Visible)
         Dim rules = New WinHost.FwPolicy2().Rules.Where(Function(r) r.Name.EndsWith(" " & TestServer.Port))
         Assert.Equal({1, 2}, rules.Select(Function(r) r.Direction).OrderBy(Function(d) d))
+        ' Closing the next form ends the program: every form closes, once.
+        second.Close()
+        Assert.Empty(Application.OpenForms)
+        Main = Nothing
     End Sub
 
     Private Sub SetInstallDate(ByVal d As Date)
