@@ -73,9 +73,10 @@ Public Class frmMain
         bMasuk.Enabled = dipilih
         bLevel.Enabled = masuk : bAdmin.Enabled = masuk
         If masuk Then Return
-        For Each f In disp.Controls.OfType(Of Form).Concat({Me})
+        OwnedForms.ToList.ForEach(Sub(o) o.Close())
+        For Each f In disp.Controls.OfType(Of Form)
             f.OwnedForms.ToList.ForEach(Sub(o) o.Close())
-            If f IsNot Me Then f.Hide()
+            f.Hide()
         Next
     End Sub
 
