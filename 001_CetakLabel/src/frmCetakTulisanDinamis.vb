@@ -47,11 +47,14 @@ Public Class frmCetakTulisanDinamis
 
             Dim centerString As New StringFormat
             centerString.Alignment = StringAlignment.Center
+            Dim brush As New SolidBrush(teks.Color)
 
             ' Horizontal position is the cell centre, which the Center format needs. Vertical
             ' position is the cell centre less half the font height; with TinggiLabel 20 and a
             ' 30-unit font height, the text top is 20/2*3.8-15 = 23 below colY.
-            .DrawString(strList(i), teks.Font, New SolidBrush(teks.Color), colX + (Seting3.LebarLabel / 2 * 3.8), colY + ((Seting3.TinggiLabel / 2) * 3.8 - (teks.Font.Height / 2)), centerString)
+            .DrawString(strList(i), teks.Font, brush, colX + (Seting3.LebarLabel / 2 * 3.8), colY + ((Seting3.TinggiLabel / 2) * 3.8 - (teks.Font.Height / 2)), centerString)
+            brush.Dispose()
+            centerString.Dispose()
 
             colX += CInt(Seting3.LebarLabel * 3.8) + CInt(Seting3.MarginLeftLabel * 3.8)
             i2 += 1

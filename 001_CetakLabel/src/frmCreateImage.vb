@@ -38,6 +38,10 @@ Public Class frmCreateImage
         gr.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
         gr.DrawString(tes, fo, v, 0, 0)
         Dim textSize As Size = gr.MeasureString(tes, fo).ToSize()
+        gr.Dispose()
+        v.Dispose()
+        c.Dispose()
+        f1.Dispose()
 
         p.Image = bm
         p.Size = textSize
@@ -56,7 +60,7 @@ Public Class frmCreateImage
         bBatal.Enabled = True
     End Sub
     Private Sub pmd(ByVal sender As Object, ByVal e As MouseEventArgs)
-        If (Not pp.BorderStyle = BorderStyle.FixedSingle) Then Exit Sub
+        If (Not CType(sender, PictureBox).BorderStyle = BorderStyle.FixedSingle) Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ix = e.X
             iy = e.Y
@@ -96,7 +100,7 @@ Public Class frmCreateImage
 
     End Sub
     Private Sub pmm(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If (Not pp.BorderStyle = BorderStyle.FixedSingle) Then Exit Sub
+        If (Not CType(sender, PictureBox).BorderStyle = BorderStyle.FixedSingle) Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim p As PictureBox
             p = DirectCast(sender, PictureBox)
@@ -123,15 +127,17 @@ Public Class frmCreateImage
         Dim gr As Graphics = Graphics.FromImage(bm)
         gr.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
-        ' Every control in work must be a PictureBox for this cast; pieces are painted in Controls
-        ' order, borderless, clipped to the panel.
-        For Each x As PictureBox In work.Controls
+        ' Every control in work must be a PictureBox for this cast; pieces are painted back to
+        ' front (the newest is first in Controls), borderless, clipped to the panel.
+        For Each x As PictureBox In work.Controls.Cast(Of PictureBox).Reverse
             gr.DrawImage(x.Image, x.Location)
         Next
+        gr.Dispose()
 
-
+        Dim lama As Image = frmCetakTulisan.pb.Image
         frmCetakTulisan.pb.Image = bm
         JpConfig.Config("img2") = bm
+        If lama IsNot Nothing Then lama.Dispose()
 
     End Sub
 
