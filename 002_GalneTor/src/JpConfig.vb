@@ -71,9 +71,9 @@ Imports System.IO
             If HasLoad Then Exit Sub
             HasLoad = True
             Dim formatter As New BinaryFormatter
-            Dim SerializationStream As Stream = New FileStream("config.bin", FileMode.Open, FileAccess.Read, FileShare.None)
-            Konfig = CType(formatter.Deserialize(SerializationStream), JpConfig)
-            SerializationStream.Close()
+            Using SerializationStream As Stream = New FileStream("config.bin", FileMode.Open, FileAccess.Read, FileShare.None)
+                Konfig = CType(formatter.Deserialize(SerializationStream), JpConfig)
+            End Using
         Catch ex As Exception
 
         End Try

@@ -139,8 +139,8 @@ Public Class JpDataInput
         If caption = "" Then caption = ID
         If MsgBox("Apakah anda akan menghapus " & Me(caption) & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Hapus Data") = MsgBoxResult.No Then Exit Sub
         If clear Then
-            Database.Delete(Table, ID & "='" & SqlText(Me(ID)) & "'")
-        Else : Database.Execute("update " & Table & " set " & cmd & " where " & ID & "='" & SqlText(Me(ID)) & "'", True, True, True, Nothing)
+            Database.Delete(Table, ID & "='" & Replace(Me(ID), "'", "''") & "'")
+        Else : Database.Execute("update " & Table & " set " & cmd & " where " & ID & "='" & Replace(Me(ID), "'", "''") & "'", True, True, True, Nothing)
         End If
         If Not callbackdelete Is Nothing Then callbackdelete.Invoke(DataDelete)
     End Sub
@@ -213,7 +213,7 @@ Public Class JpDataInput
                             .Tag = Label2.Text
                             .AccessibleName = item.NamaItem
                             AddHandler .KeyDown, AddressOf JpTools.KeyDownMove
-                            If IsEdit Then adaptifItem.Text = Me(item.NamaItem).Split("|")(b)
+                            If IsEdit Then adaptifItem.Text = Split(Me(item.NamaItem), "|").ElementAtOrDefault(b)
                         End With
                     Next
                 Else
@@ -439,6 +439,8 @@ Public Class JpDataInput
 
     Default Friend Property GetRow(ByVal columnName As String) As String
         Get
+            ' A database null reads as Nothing.
+            If IsDBNull(dgvRow.Cells(columnName).Value) Then Return Nothing
             Return dgvRow.Cells(columnName).Value
         End Get
         Set(ByVal value As String)
@@ -521,10 +523,10 @@ Public Class JpDataInput
             DataBaru = New Collection()
             If IsEdit Then
                 If ID.Length > 0 Then
-                    .Edit(ID & "='" & SqlText(Me(ID)) & "' " & IIf(Filter = "", "", " and " & Filter))
+                    .Edit(ID & "='" & Replace(Me(ID), "'", "''") & "' " & IIf(Filter = "", "", " and " & Filter))
                 Else
                     Dim item As JpDataItem = ListItem.Where(Function(w) w.NamaItem.ToString.ToLower = ID.ToLower()).Select(Function(t) t).ElementAtOrDefault(0)
-                    .Edit(item.NamaItem & "='" & SqlText(Me(ID)) & "' " & IIf(item.Filter = "", "", " and " & item.Filter))
+                    .Edit(item.NamaItem & "='" & Replace(Me(ID), "'", "''") & "' " & IIf(item.Filter = "", "", " and " & item.Filter))
                 End If
             Else : .Add()
             End If

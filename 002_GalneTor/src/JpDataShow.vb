@@ -61,8 +61,8 @@ Public Class JpDataShow
         Return Me.Dgv
     End Function
     Public Function Filter(ByVal query As String) As TextBox
-        ' The query is a format string, and {0} receives the search text.
-        Me.Dgv.Filter(String.Format(query, Me.tCari.Text))
+        ' The query is a format string, and {0} receives the search text, its quotes doubled.
+        Me.Dgv.Filter(String.Format(query, Me.tCari.Text.Replace("'", "''")))
         Return Me.tCari
     End Function
 #End Region
@@ -98,7 +98,7 @@ Public Class JpDataShow
     ''' </summary>
     Private Sub _KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         On Error Resume Next
-        If Not Me.Enabled Then Return
+        If Not Me.Enabled Or Not Me.Visible Then Return
         With tCari
             If Not .Focused Then
                 ' Esc is not typed; _KeyDown clears the box instead.
@@ -111,7 +111,7 @@ Public Class JpDataShow
                         If .SelectionLength = 0 Then
                             .AppendText(e.KeyChar)
                         Else
-                            .Text = Replace(.Text, .SelectedText, e.KeyChar)
+                            .SelectedText = e.KeyChar
                         End If
                     End If
                 End If
@@ -130,7 +130,7 @@ Public Class JpDataShow
         End With
     End Sub
     Private Sub _KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
-        If Not Me.Enabled Then Return
+        If Not Me.Enabled Or Not Me.Visible Then Return
         Try
             Select Case e.KeyCode
 
@@ -167,6 +167,12 @@ Public Class JpDataShow
                     ElseIf e.KeyCode = Keys.F5 Then
                         tombol = bReload
                     ElseIf e.KeyCode = Keys.Delete Then
+                        ' Delete in a text box erases text there.
+                        Dim fokus As Control = FrmMain.ActiveControl
+                        While TypeOf fokus Is ContainerControl
+                            fokus = CType(fokus, ContainerControl).ActiveControl
+                        End While
+                        If TypeOf fokus Is TextBoxBase Then Exit Sub
                         tombol = bHapus
                     Else
                         Exit Sub
@@ -221,6 +227,15 @@ Public Class JpDataShow
         Dim args As New DataGridViewCellContextMenuStripNeededEventArgs(e.ColumnIndex, e.RowIndex)
         Dgv_CellContextMenuStripNeeded(sender, args)
         If args.ContextMenuStrip IsNot Nothing Then args.ContextMenuStrip.Show(Cursor.Position)
+    End Sub
+
+    ''' <summary>
+    ''' The main form outlives this screen, so its key handlers are let go with the screen.
+    ''' </summary>
+    Private Sub JpDataShow_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If FrmMain Is Nothing Then Return
+        RemoveHandler FrmMain.KeyPress, AddressOf _KeyPress
+        RemoveHandler FrmMain.KeyDown, AddressOf _KeyDown
     End Sub
 
     Private Sub Dgv_CellMouseDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles Dgv.CellMouseDoubleClick

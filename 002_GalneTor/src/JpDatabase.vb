@@ -48,12 +48,13 @@ Public Class JpDatabase
                 .Server = Server, .UserID = JpGenerator.BacaKode(JpServer.UserMysql),
                 .Password = JpGenerator.BacaKode(JpServer.PasswordMysql), .Port = Port}.ConnectionString
 
-            Dim c As New MySqlConnection(Configstr)
-            c.Open()
-            Dim cmd As MySqlCommand = c.CreateCommand
-            cmd.CommandText = String.Format("create database if not exists `{0}`;GRANT ALL ON {0}.* TO '{1}'@'localhost';GRANT ALL ON {0}.* TO '{1}'@'%';FLUSH PRIVILEGES", NamaDatabase, JpStartUp.mDatabaseProperty.UserMysql)
-            cmd.ExecuteNonQuery()
-            cmd = Nothing
+            Using c As New MySqlConnection(Configstr)
+                c.Open()
+                Dim cmd As MySqlCommand = c.CreateCommand
+                cmd.CommandText = String.Format("create database if not exists `{0}`;GRANT ALL ON {0}.* TO '{1}'@'localhost';GRANT ALL ON {0}.* TO '{1}'@'%';FLUSH PRIVILEGES", NamaDatabase, JpStartUp.mDatabaseProperty.UserMysql)
+                cmd.ExecuteNonQuery()
+                cmd = Nothing
+            End Using
             Return True
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -94,6 +95,7 @@ Public Class JpDatabase
             Reader = Cmd.ExecuteReader
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Kesalahan")
+            Return False
         End Try
         Return Reader.HasRows
     End Function
@@ -273,6 +275,7 @@ Public Class JpDatabase
 
         If paramObject Is Nothing And ItemObject.Count > 0 Then
             paramObject = ItemObject.ToArray
+            ItemObject.Clear()
         End If
         Connect(Prompt)
         Dim c As MySqlCommand
@@ -294,7 +297,7 @@ Public Class JpDatabase
                 If paramObject IsNot Nothing Then
                     For i As Integer = 0 To paramObject.Length - 1
                         idx.Add("@param" & i)
-                        Select Case paramObject(i).GetType
+                        Select Case paramObject(i)?.GetType
                             Case GetType(Bitmap)
                                 Dim PictureBox As New PictureBox
                                 With PictureBox
@@ -376,9 +379,9 @@ Public Class JpDatabase
             KeyFile = Replace(KeyFile, "/", "\")
             My.Computer.FileSystem.CreateDirectory(System.IO.Path.GetDirectoryName(KeyFile))
             SendCommand(PathDrive & "  cd " & PathDump & " && mysqldump -h " & Server & " -P " & Port & " " _
-                        & "-u " & UserID & " -p" & Password & " " & Database & " -r """ & KeyFile & """")
+                        & "-u " & UserID & " -p" & Password & " " & Database & " -r """ & KeyFile & """ && echo --end--")
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Backup Database")
         End Try
 
     End Sub
@@ -388,13 +391,17 @@ Public Class JpDatabase
             Dim DLG As New OpenFileDialog With {.Filter = "SQL File(*.sql)|*.sql|All files (*.*)|*.*"}
             If DLG.ShowDialog = DialogResult.Cancel Then Return
             Dim Konten As String = My.Computer.FileSystem.ReadAllText(DLG.FileName)
-            If Konten.Length = Replace(Konten, param, "", , , CompareMethod.Text).Length Then
+            If param <> "" And Konten.Length = Replace(Konten, param, "", , , CompareMethod.Text).Length Then
                 MsgBox("File salah! Pastikan file diimpor dari hasil ekspor aplikasi yang sama", MsgBoxStyle.Exclamation, "Impor Database")
                 Return
             End If
             SendCommand(PathDrive & "  cd " & PathDump & "\ " & "&& " & " mysql -h " & Server & " -P " & Port & " " & _
-                        "-u " & UserID & " -p" & Password & " " & Database & " < """ & DLG.FileName & """")
-            MsgBox("Database berhasil diimpor", MsgBoxStyle.Information, "Impor Database")
+                        "-u " & UserID & " -p" & Password & " " & Database & " < """ & DLG.FileName & """ && echo --end--")
+            If Proses Then
+                MsgBox("Database berhasil diimpor", MsgBoxStyle.Information, "Impor Database")
+            Else
+                MsgBox("Database gagal diimpor", MsgBoxStyle.Exclamation, "Impor Database")
+            End If
             Return
 
         Catch ex As Exception
@@ -448,12 +455,19 @@ Public Class JpDatabase
         AddHandler p.ErrorDataReceived, AddressOf Async_Data_Received
         AddHandler p.OutputDataReceived, AddressOf Async_Data_Received
 
+        Proses = False
         p.Start()
         p.BeginOutputReadLine()
         p.BeginErrorReadLine()
 
         p.StandardInput.WriteLine(command)
-
+        p.StandardInput.WriteLine("exit")
+        ' The shell ends after the command; its output is read to the end before it is let go.
+        Do Until p.HasExited
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        p.WaitForExit()
         p.Dispose()
         info = Nothing
     End Sub
@@ -488,7 +502,7 @@ hitung:
         q = "select " & ColumnName & " from " & TableName & " where " & ColumnName & "='" & Ret & "' " & filter & ";"
         Reader = ExecuteReader(q)
         If Reader Is Nothing Then
-            GoTo hitung
+            Return Ret
         Else
             If Reader.HasRows Then
                 GoTo hitung

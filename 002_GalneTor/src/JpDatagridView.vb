@@ -26,11 +26,11 @@ Public Class JpDatagridView
 
     Public Sub setBaris(i As Integer, Optional col As Integer = 1)
         Try
-            ' A negative i selects the first row, and i equal to Rows.Count selects the last.
+            ' A negative i selects the first row, and i at or past Rows.Count selects the last.
             If i < 0 Then
                 i = 0
             ElseIf i >= Rows.Count Then
-                i -= 1
+                i = Rows.Count - 1
             End If
             ClearSelection()
             ' Hidden columns are skipped because a hidden cell cannot become CurrentCell.
@@ -46,7 +46,7 @@ Public Class JpDatagridView
 
     Public Sub SetBarisX(str As String, Optional col As Integer = 0)
         Try
-            For a = 0 To Rows.Count
+            For a = 0 To Rows.Count - 1
                 ' Only the first matching row is selected, and focus always goes to column 1.
                 If Rows(a).Cells(col).Value = str Then
                     ClearSelection()

@@ -16,7 +16,7 @@ Public Class JpLog
         Get
             If JpStartUp.mSetting Is Nothing Then Return Nothing
             Dim dr() As DataRow = dtLog.Select("nama_log='" & Replace(NamaLog, "'", "''") & "'")
-            If dr.Length = 0 Then Return Nothing
+            If dr.Length = 0 OrElse IsDBNull(dr(0)!nilai) Then Return Nothing
             Return dr(0)!nilai
         End Get
         Set(ByVal value As String)

@@ -127,6 +127,6 @@ Public Class JpPreview
             cPage.Items.Add(i)
         Next
         cPage.SelectedIndex = 0
-        cPage.Text = Preview.StartPage
+        cPage.Text = Preview.StartPage + 1
     End Sub
 End Class

@@ -17,7 +17,7 @@ Public Class JpServer
     Friend Shared svrol, dtbol, usrol, prtol, pas As String
     Friend Shared mParent As Form
     Private Shared WithEvents pInfo As Panel
-    Friend Shared WithEvents lInfo As Label
+    Friend Shared WithEvents lInfo As New Label
 
     Friend Shared Sub GetDir()
         Dim WshShell As Object = CreateObject("WScript.Shell")

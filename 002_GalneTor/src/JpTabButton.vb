@@ -21,12 +21,11 @@ Public Class JpTabButton
         If Parent Is Nothing Then
             Return
         End If
-        ' Siblings must match the exact type and have a different Name to be deselected, so a
-        ' sibling sharing this Name stays selected.
+        ' Siblings of the exact type are deselected, whatever their Name.
         For Each ctrl As Control In Parent.Controls
             If ctrl.[GetType]() Is [GetType]() Then
                 Dim item As JpTabButton = CType(ctrl, JpTabButton)
-                If item.Name <> Name Then
+                If item IsNot Me Then
                     item.IsSelected = False
                 End If
             End If
@@ -142,13 +141,19 @@ Public Class JpTabButton
 
         g.SmoothingMode = SmoothingMode.HighQuality
 
-        g.FillPath(New SolidBrush(mBackColor), gph)
+        Dim backBrush As New SolidBrush(mBackColor), foreBrush As New SolidBrush(mForeColor)
+        g.FillPath(backBrush, gph)
 
-        g.DrawString(Text, Font, New SolidBrush(mForeColor),
+        g.DrawString(Text, Font, foreBrush,
                      CSng((Width / 2) - (GetTextSize().Width / 2)),
                      CSng(Height / 2 - GetTextSize().Height / 2 + xTopRight / 2))
 
         pevent.Graphics.DrawImage(bm, 0, 0)
+        backBrush.Dispose()
+        foreBrush.Dispose()
+        p.Dispose()
+        drawPen.Dispose()
+        gph.Dispose()
         bm.Dispose()
         g.Dispose()
     End Sub

@@ -279,8 +279,9 @@ Partial Public Class JpTextDatagrid
 
     Private Sub Me_Disposed(ByVal s As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         ' The grid lives in the parent's Controls, not this panel's, so it is disposed explicitly
-        ' here.
+        ' here; the form's key handlers are let go.
         Call dgv.Dispose()
+        frmMain = Nothing
     End Sub
 
 
@@ -335,9 +336,8 @@ Partial Public Class JpTextDatagrid
                     If .SelectionLength = 0 Then
                         .AppendText(e.KeyChar)
                     Else
-                        ' Replace swaps every occurrence of the selected text, not only the
-                        ' selection: in "aa" with one "a" selected, typing "b" gives "bb".
-                        .Text = Replace(.Text, .SelectedText, e.KeyChar)
+                        ' The key takes the selection's place.
+                        .SelectedText = e.KeyChar
                     End If
 
                 End If

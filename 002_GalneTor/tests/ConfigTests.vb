@@ -24,5 +24,12 @@ Public Class ConfigTests
         JpConfig.Config("judul") = "Toko"                   ' a write before any read
         Start()
         Assert.Equal({30, "Toko"}, {JpConfig.Config("jumlah"), JpConfig.Config("judul")})
+
+        IO.File.WriteAllText("config.bin", "rusak")         ' a damaged file: no values, and saving works
+        Start()
+        Assert.Null(JpConfig.Config("jumlah"))
+        JpConfig.Config("jumlah") = 31
+        Start()
+        Assert.Equal(31, JpConfig.Config("jumlah"))
     End Sub
 End Class

@@ -50,6 +50,18 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Sub TabButton_SelectingOneDeselectsTheOthers()
+        Dim f As New Form
+        Dim tabs = {New JpTabButton, New JpTabButton, New JpTabButton}
+        f.Controls.AddRange(tabs)
+        f.Show()
+        Assert.Equal({False, False, True}, tabs.Select(Function(t) t.IsSelected))   ' the last one added
+        tabs(0).SelectItem()
+        Assert.Equal({True, False, False}, tabs.Select(Function(t) t.IsSelected))
+        f.Close()
+    End Sub
+
+    <Fact>
     Sub DatagridView_SetBarisXSelectsTheRowHoldingTheValueAndFilterCounts()
         Dim f As New Form
         Dim g As New JpDatagridView

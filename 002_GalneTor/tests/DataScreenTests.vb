@@ -168,6 +168,26 @@ Public Class DataScreenTests
     End Sub
 
     <Fact>
+    Sub DataInput_EditsThenDeletesARowWithEmptyColumnsAndAQuotedName()
+        NewTable()
+        db.Execute("insert into tbuji (id, nama) values (1, 'Ma''ruf')", True, True, False)
+        Dim owner As New Form
+        owner.Show()
+        Dim dgv As New JpDatagridView With {.DataSource = Rows("select * from tbuji")}
+        owner.Controls.Add(dgv)
+        Input().ShowEdit(owner, "Edit Uji", dgv, "id", Sub(a As Collection, b As Collection)
+                                                       End Sub)
+        Dim f = OpenForm("Edit Uji")
+        Assert.Equal({"Ma'ruf", "", "0", ""}, {Box(f, "nama").Text, Box(f, "kota").Text, Box(f, "Panjang").Text, Box(f, "Bahan").Text})
+        f.Close()
+        Using New MsgBoxes("Yes")
+            Input().Delete(dgv, "nama")
+        End Using
+        Assert.Equal(0, Rows("select * from tbuji").Rows.Count)
+        owner.Close()
+    End Sub
+
+    <Fact>
     Sub DataShow_RoutesTheMainFormsKeysAndMenuToItsCallbacks()
         Dim main As New Host, old = JpStartUp.FrmMain
         JpStartUp.FrmMain = main
@@ -197,6 +217,8 @@ Public Class DataScreenTests
             main.Ketik("b")
             Assert.Equal("b", show.tCari.Text)
             Assert.True(show.tCari.Focused)
+            main.Tekan(Keys.Delete)             ' erases in the search box, deletes no row
+            Assert.DoesNotContain("delete", calls)
             Assert.Equal(2, grid.Rows.Count)
             main.Tekan(Keys.Escape)
             Assert.Equal({"", "3"}, {show.tCari.Text, grid.Rows.Count.ToString})

@@ -91,6 +91,10 @@ Public Class DatabaseTests
         Assert.Equal("NT0002", db.Notis("tbjual", "nota", "NT"))
         db.Execute("insert into tbjual values ('NT0003')", True, True, False)
         Assert.Equal("NT0004", db.Notis("tbjual", "nota", "NT"))
+        Using d As New Dialogs("OK")                          ' the free-code check fails once, shown
+            Assert.Equal("NT0005", db.Notis("tbjual", "nota", "NT", 4, "tidak_ada=1"))
+            Assert.Single(d.Seen)
+        End Using
     End Sub
 
     <Fact>
@@ -166,14 +170,6 @@ Public Class DatabaseTests
         Return New JpDatabase With {.Port = TestServer.Port, .UserID = "jpapp", .Password = "rahasia", .Database = "jp_data"}
     End Function
 
-    Private Function WaitRows(query As String, want As String) As String
-        For i = 1 To 50
-            If Rows(query) = want Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Return Rows(query)
-    End Function
-
     <Fact>
     Sub ExportThenRestoreDatabase()
         db.Execute("create or replace table tbsimpan (id int, nama varchar(9))", True, True, False)
@@ -189,10 +185,10 @@ Public Class DatabaseTests
         Next
         db.Execute("delete from tbsimpan", True, True, False)
         Using d As New Dialogs(file, "OK")
-            app.Restore("jp_data")
+            app.Restore()
             Assert.Equal("Impor Database: Database berhasil diimpor", d.Seen(1))
         End Using
-        Assert.Equal("1,satu|2,dua", WaitRows("select * from tbsimpan", "1,satu|2,dua"))
+        Assert.Equal("1,satu|2,dua", Rows("select * from tbsimpan"))
     End Sub
 
     <Fact>
@@ -230,7 +226,7 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
-    Sub RestoreRefusesFileWithoutMark()
+    Sub RestoreRefusesFileWithoutMark_ReportsAFailedImport()
         db.Execute("create or replace table tbtolak (id int)", True, True, False)
         Dim file = TempFile(".sql")
         IO.File.WriteAllText(file, "insert into tbtolak values (1);")
@@ -240,6 +236,11 @@ Public Class DatabaseTests
         End Using
         Threading.Thread.Sleep(500)
         Assert.Equal("", Rows("select * from tbtolak"))
+        IO.File.WriteAllText(file, "-- jp_data" & vbLf & "insert into tbtolak values (1;")
+        Using d As New Dialogs(file, "OK")
+            AppDatabase().Restore("jp_data")
+            Assert.Equal("Impor Database: Database gagal diimpor", d.Seen(1))
+        End Using
     End Sub
 
     <Fact>

@@ -76,7 +76,7 @@ Public Class StartUpTests
         TestServer.Database().Execute("drop database if exists UJI_1_dbutama_toko_g4", True, False, False)
         Dim combo As New ComboBox
         Main.Controls.Add(combo)
-        JpServer.SelectDatabase("toko g4", Db, Main)
+        JpServer.SelectDatabase("toko g4", Db)            ' no form to show progress on
         Db.Execute("insert into tbadmin values ({0}, {1}, {2})", "kasir", "k", "Administrator")
         JpServer.SelectDatabase("toko g4", Db, Main)
         Assert.Equal(2, Db.GetDatatable("select * from tbadmin").Rows.Count)
@@ -123,5 +123,7 @@ Public Class StartUpTests
         Assert.True(JpServer.SubmitAdmin(user, pass, Db))
         Assert.Equal("server : localhost  db : toko g5", InfoStatusBar.lServer.Text)
         Assert.Equal("Administrator", JpLog.Log("level"))
+        JpLog.Log("level") = Nothing
+        Assert.Null(JpLog.Log("level"))
     End Sub
 End Class
