@@ -251,7 +251,6 @@ Public Class DataScreenTests
             .ListMenu = New JpLevelListMenu(New JpLevelMenu("data", "root", "1", "1", "1"), New JpLevelMenu("data_barang", "data", "1", "0", "1"),
                                             New JpLevelMenu("laporan", "root", "1", "0", "0"))}
         JpLevel.dblevel = db
-        JpServer.lInfo = New Label
         JpLevel.InstallLevel()
         Dim oldSetting = JpStartUp.mSetting
         JpStartUp.mSetting = New JpSetting()
