@@ -4,7 +4,8 @@ Imports Cetak_Label.My.MyProject
 Imports GalneTor
 
 ''' <summary>
-''' Jobs C2–C5 through the program's own default forms, as frmMain opens them.
+''' Cetak Gambar, Cetak Tulisan, Cetak Tulisan Dinamis and the settings kept between starts,
+''' through the program's own default forms, as frmMain opens them.
 ''' </summary>
 Public Class CetakJobTests
 

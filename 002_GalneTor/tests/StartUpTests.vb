@@ -1,8 +1,8 @@
 Imports GalneTor
 
 ''' <summary>
-''' Jobs G1-G5: the library's start-up, trial licence, settings, company databases and login, as the
-''' example program joins them.
+''' The library's start-up, trial licence, settings, company databases and login, as the example
+''' program joins them.
 ''' </summary>
 Public Class StartUpTests
     Implements IDisposable
@@ -19,7 +19,7 @@ Public Class StartUpTests
     End Sub
 
     <Fact>
-    Public Sub G1_StartBringsUpTheStoppedServerAndShowsTheNextForm_ASecondStartFindsItRunning()
+    Public Sub StartBringsUpTheStoppedServerAndShowsTheNextForm_ASecondStartFindsItRunning()
         Process.Start("bash", String.Format("""{0}/mysqld-service"" stop {1}", TestServer.Stubs, TestServer.Port)).WaitForExit()
         Dim first As Form = Start()
         Assert.True(first.Visible)
@@ -41,7 +41,7 @@ Public Class StartUpTests
     End Sub
 
     <Fact>
-    Public Sub G2_TrialTextInTheStatusBar_WritesRefusedOnceTheInstallDateLiesPastTheTrial()
+    Public Sub TrialTextInTheStatusBar_WritesRefusedOnceTheInstallDateLiesPastTheTrial()
         EnsureStarted()
         SetInstallDate(Today)
         Start()
@@ -61,31 +61,31 @@ Public Class StartUpTests
     End Sub
 
     <Fact>
-    Public Sub G3_SettingWrittenIsThereAtTheNextStart_UndeclaredOnesRemoved()
+    Public Sub SettingWrittenIsThereAtTheNextStart_UndeclaredOnesRemoved()
         EnsureStarted()
-        JpSetting.Settings("judul") = "Judul G3"
+        JpSetting.Settings("judul") = "Judul baru"
         TestServer.Database("UJI_1_dbsetting").Execute("insert into tbsetting (nama_setting, kategori, nilai) values ({0}, {1}, {2})", "lama", "x", "y")
         Start()
-        Assert.Equal("Judul G3", JpSetting.Settings("judul"))
+        Assert.Equal("Judul baru", JpSetting.Settings("judul"))
         Assert.Null(JpSetting.Settings("lama"))
     End Sub
 
     <Fact>
-    Public Sub G4_CompanyDatabaseCreatedListedSelected_DeletedAfterItsPasswordAndExport()
+    Public Sub CompanyDatabaseCreatedListedSelected_DeletedAfterItsPasswordAndExport()
         EnsureStarted()
-        TestServer.Database().Execute("drop database if exists UJI_1_dbutama_toko_g4", True, False, False)
+        TestServer.Database().Execute("drop database if exists UJI_1_dbutama_toko_hapus", True, False, False)
         Dim combo As New ComboBox
         Main.Controls.Add(combo)
-        JpServer.SelectDatabase("toko g4", Db)            ' no form to show progress on
+        JpServer.SelectDatabase("toko hapus", Db)          ' no form to show progress on
         Db.Execute("insert into tbadmin values ({0}, {1}, {2})", "kasir", "k", "Administrator")
-        JpServer.SelectDatabase("toko g4", Db, Main)
+        JpServer.SelectDatabase("toko hapus", Db, Main)
         Assert.Equal(2, Db.GetDatatable("select * from tbadmin").Rows.Count)
         JpServer.ShowDatabases(Db, combo)
-        combo.SelectedIndex = combo.FindStringExact("toko g4")
-        Assert.Equal("toko g4", combo.Text)
-        Assert.Equal("toko g4", JpSetting.Settings("database"))
+        combo.SelectedIndex = combo.FindStringExact("toko hapus")
+        Assert.Equal("toko hapus", combo.Text)
+        Assert.Equal("toko hapus", JpSetting.Settings("database"))
 
-        Dim dump As String = IO.Path.Combine(IO.Path.GetTempPath(), "g4-" & TestServer.Port & ".sql")
+        Dim dump As String = IO.Path.Combine(IO.Path.GetTempPath(), "hapus-" & TestServer.Port & ".sql")
         IO.File.Delete(dump)
         Dim password = Function(p As String) New Action(Of Form)(Sub(f)
                                                                      AllControls(f).OfType(Of TextBox).First.Text = p
@@ -97,14 +97,14 @@ Public Class StartUpTests
                                                                                           End Sub), "OK")
         JpServer.DeleteDb(Db, combo, Main)
         Assert.Equal(7, Captions.Count)
-        Assert.False(TestServer.Database().CheckDatabase("UJI_1_dbutama_toko_g4"))
+        Assert.False(TestServer.Database().CheckDatabase("UJI_1_dbutama_toko_hapus"))
         Assert.Contains("tbadmin", IO.File.ReadAllText(dump))
     End Sub
 
     <Fact>
-    Public Sub G5_LoginAccepted_RefusedForAnEmptyFieldAWrongNameAWrongPassword()
+    Public Sub LoginAccepted_RefusedForAnEmptyFieldAWrongNameAWrongPassword()
         EnsureStarted()
-        JpServer.SelectDatabase("toko g5", Db, Main)
+        JpServer.SelectDatabase("toko masuk", Db, Main)
         Dim user As New TextBox, pass As New TextBox
         Answer("OK", "OK", "OK", "OK")
         Assert.False(JpServer.SubmitAdmin(user, pass, Db))
@@ -121,7 +121,7 @@ Public Class StartUpTests
         Assert.Equal({"Data Kurang Lengkap", "Data Kurang Lengkap", "Gagal Masuk", "Gagal Masuk"}, Captions)
         pass.Text = "admin"
         Assert.True(JpServer.SubmitAdmin(user, pass, Db))
-        Assert.Equal("server : localhost  db : toko g5", InfoStatusBar.lServer.Text)
+        Assert.Equal("server : localhost  db : toko masuk", InfoStatusBar.lServer.Text)
         Assert.Equal("Administrator", JpLog.Log("level"))
         JpLog.Log("level") = Nothing
         Assert.Null(JpLog.Log("level"))
