@@ -4,7 +4,7 @@ Public Class frmCetakGambar
 
     Private iKonten As Integer = 1
 
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCetakGambar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         pb.Image = JpConfig.Config("img")
         pv.Document = doc
@@ -31,7 +31,7 @@ Public Class frmCetakGambar
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bPreview.Click
+    Private Sub bPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bPreview.Click
         pv.RefreshPreview()
 
     End Sub
@@ -41,11 +41,11 @@ Public Class frmCetakGambar
         Dim g As Graphics = e.Graphics
         g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
-        Dim dk As Integer = 0
+        Dim kolom As Integer = 0
         ' Every setting is scaled by the same 3.8 factor; for example, a label width of 50 draws
         ' 190 units wide.
         Dim lebarSementara As Integer = (Seting1.MarginLeftLabel * 3.8) + CInt(Seting1.MarginLeftKertas * 3.8)
-        Dim tingginSementara As Integer = (Seting1.MarginTopLabel * 3.8) + CInt(Seting1.MarginTopKertas * 3.8)
+        Dim tinggiSementara As Integer = (Seting1.MarginTopLabel * 3.8) + CInt(Seting1.MarginTopKertas * 3.8)
 
         Dim jumlahKonten As Integer = 0
 
@@ -53,17 +53,17 @@ Public Class frmCetakGambar
 
             ' When the column count is reached, move down one label height plus the top gap and
             ' return to the left margin.
-            If dk = Seting1.JumlahKolom Then   'cek kolom
-                tingginSementara += (CInt(Seting1.TinggiLabel * 3.8) + CInt(Seting1.MarginTopLabel * 3.8))
+            If kolom = Seting1.JumlahKolom Then   'cek kolom
+                tinggiSementara += (CInt(Seting1.TinggiLabel * 3.8) + CInt(Seting1.MarginTopLabel * 3.8))
 
-                dk = 0
+                kolom = 0
                 lebarSementara = (Seting1.MarginLeftKertas * 3.8) + CInt(Seting1.MarginLeftLabel * 3.8)
             End If
 
-            g.DrawImage(pb.Image, lebarSementara, tingginSementara, CInt(Seting1.LebarLabel * 3.8), CInt(Seting1.TinggiLabel * 3.8)) 'gambar
+            g.DrawImage(pb.Image, lebarSementara, tinggiSementara, CInt(Seting1.LebarLabel * 3.8), CInt(Seting1.TinggiLabel * 3.8)) 'gambar
 
             lebarSementara += (CInt(Seting1.LebarLabel * 3.8) + CInt(Seting1.MarginLeftLabel * 3.8))
-            dk += 1
+            kolom += 1
             jumlahKonten += 1
 
             ' A page holds JumlahBaris × JumlahKolom labels. When it is full and more remain, the

@@ -10,7 +10,7 @@ Public Class frmCetakTulisan
 
     End Sub
 
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCetakTulisan_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         pg.SelectedObject = Seting2
 
@@ -23,7 +23,7 @@ Public Class frmCetakTulisan
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bPreview.Click
+    Private Sub bPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bPreview.Click
 
         pv.RefreshPreview()
 
@@ -40,8 +40,8 @@ Public Class frmCetakTulisan
         Dim jumlah_kolom As Integer = 0
         ' Every setting is scaled by the same 3.8 factor, so paper, margins and label sizes must
         ' share one unit.
-        Dim NewMargin2 As Integer = CInt(Seting2.MarginLeftKertas * 3.8 + CInt(Seting2.MarginLeftLabel * 3.8))
-        Dim NewMargin1 As Integer = CInt(Seting2.MarginTopKertas * 3.8 + CInt(Seting2.MarginTopLabel * 3.8))
+        Dim lebarSementara As Integer = CInt(Seting2.MarginLeftKertas * 3.8 + CInt(Seting2.MarginLeftLabel * 3.8))
+        Dim tinggiSementara As Integer = CInt(Seting2.MarginTopKertas * 3.8 + CInt(Seting2.MarginTopLabel * 3.8))
         Dim lblCount As Integer = 0
 
         ' Each page resumes at iKonten. If the count is below iKonten, nothing is drawn and
@@ -50,14 +50,14 @@ Public Class frmCetakTulisan
 
             'Jika jumlah kolom = batas kolom, berpindah ke baris berikutnya
             If jumlah_kolom = Seting2.JumlahKolom Then
-                NewMargin1 = NewMargin1 + (CInt(Seting2.TinggiLabel * 3.8) + CInt(Seting2.MarginTopLabel * 3.8))
+                tinggiSementara = tinggiSementara + (CInt(Seting2.TinggiLabel * 3.8) + CInt(Seting2.MarginTopLabel * 3.8))
                 jumlah_kolom = 0
-                NewMargin2 = CInt(Seting2.MarginLeftKertas * 3.8 + CInt(Seting2.MarginLeftLabel * 3.8))
+                lebarSementara = CInt(Seting2.MarginLeftKertas * 3.8 + CInt(Seting2.MarginLeftLabel * 3.8))
             End If
             'Gambarkan di pageGraphic
-            g.DrawImage(pb.Image, NewMargin2, NewMargin1, CInt(Seting2.LebarLabel * 3.8), CInt(Seting2.TinggiLabel * 3.8))
+            g.DrawImage(pb.Image, lebarSementara, tinggiSementara, CInt(Seting2.LebarLabel * 3.8), CInt(Seting2.TinggiLabel * 3.8))
             'Ubah Margin dan counter
-            NewMargin2 = NewMargin2 + (CInt(Seting2.LebarLabel * 3.8) + CInt(Seting2.MarginLeftLabel * 3.8))
+            lebarSementara = lebarSementara + (CInt(Seting2.LebarLabel * 3.8) + CInt(Seting2.MarginLeftLabel * 3.8))
             jumlah_kolom = jumlah_kolom + 1
             'Pembentukan halaman baru
             lblCount += 1

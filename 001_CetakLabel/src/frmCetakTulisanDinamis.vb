@@ -11,7 +11,7 @@ Public Class frmCetakTulisanDinamis
          Color = Color.Black
       End Sub
    End Class
-   Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+   Private Sub frmCetakTulisanDinamis_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
       ' Create default text settings on first run, so teks is never Nothing.
       If JpConfig.Config("teks") Is Nothing Then
          JpConfig.NewConfig("teks") = New clsTeks
@@ -32,16 +32,16 @@ Public Class frmCetakTulisanDinamis
    Private Sub doc_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles doc.PrintPage
       With e.Graphics
          .CompositingQuality = Drawing2D.CompositingQuality.HighQuality
-         Dim i1, i2 As Integer
-         i2 = 0
-         i1 = 0
+         Dim jumlahKonten, kolom As Integer
+         kolom = 0
+         jumlahKonten = 0
          Dim colX As Integer = Seting3.MarginLeftLabel * 3.8 + CInt(Seting3.MarginLeftKertas * 3.8)
          Dim colY As Integer = Seting3.MarginTopLabel * 3.8 + CInt(Seting3.MarginTopKertas * 3.8)
          For i = iKonten To strList.Length - 1
             ' After JumlahKolom labels, move down one label row and back to the first column.
-            If i2 = Seting3.JumlahKolom Then
+            If kolom = Seting3.JumlahKolom Then
                colY += CInt(Seting3.TinggiLabel * 3.8) + CInt(Seting3.MarginTopLabel * 3.8)
-               i2 = 0 'kembali ke kolom 0 pada baris baru
+               kolom = 0 'kembali ke kolom 0 pada baris baru
                colX = Seting3.MarginLeftKertas * 3.8 + CInt(Seting3.MarginLeftLabel * 3.8)
             End If
 
@@ -57,11 +57,11 @@ Public Class frmCetakTulisanDinamis
             centerString.Dispose()
 
             colX += CInt(Seting3.LebarLabel * 3.8) + CInt(Seting3.MarginLeftLabel * 3.8)
-            i2 += 1
-            i1 += 1
+            kolom += 1
+            jumlahKonten += 1
             ' A page holds JumlahBaris*JumlahKolom labels, for example 3*4 = 12, so 30 lines print
             ' as 12, 12 and 6. The next page resumes at i+1.
-            If i1 = Seting3.JumlahBaris * Seting3.JumlahKolom And strList.Length - 1 > i Then
+            If jumlahKonten = Seting3.JumlahBaris * Seting3.JumlahKolom And strList.Length - 1 > i Then
                e.HasMorePages = True
                iKonten = i + 1
                Exit Sub
@@ -81,7 +81,7 @@ Public Class frmCetakTulisanDinamis
       strList = rtc.Text.Split(ControlChars.Lf)
    End Sub
 
-   Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+   Private Sub frmCetakTulisanDinamis_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
    End Sub
 

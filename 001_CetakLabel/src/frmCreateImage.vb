@@ -7,11 +7,11 @@ Public Class frmCreateImage
     ''' </summary>
     Dim pp As PictureBox
     Dim ix, iy As Integer
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bTambah.Click
-        Dim tes As String
-        tes = InputBox("Masukkan text")
+    Private Sub bTambah_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bTambah.Click
+        Dim teks As String
+        teks = InputBox("Masukkan text")
         ' InputBox returns an empty string on cancel too, so cancelling adds nothing.
-        If (tes = "") Then Exit Sub
+        If (teks = "") Then Exit Sub
         Dim p As PictureBox
         p = New PictureBox
         With p
@@ -30,16 +30,16 @@ Public Class frmCreateImage
 
         Dim c As New ColorDialog
         c.ShowDialog()
-        Dim v As New SolidBrush(c.Color)
+        Dim brush As New SolidBrush(c.Color)
 
         ' Text past 500x500 is cut off; the box is then shrunk to the measured text.
         Dim bm As New Bitmap(500, 500)
         Dim gr As Graphics = Graphics.FromImage(bm)
         gr.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
-        gr.DrawString(tes, fo, v, 0, 0)
-        Dim textSize As Size = gr.MeasureString(tes, fo).ToSize()
+        gr.DrawString(teks, fo, brush, 0, 0)
+        Dim textSize As Size = gr.MeasureString(teks, fo).ToSize()
         gr.Dispose()
-        v.Dispose()
+        brush.Dispose()
         c.Dispose()
         f1.Dispose()
 
@@ -67,7 +67,7 @@ Public Class frmCreateImage
         End If
 
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bClear.Click
+    Private Sub bClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bClear.Click
 
         For i As Integer = work.Controls.Count - 1 To 0 Step -1
             work.Controls.RemoveAt(i)
@@ -117,7 +117,7 @@ Public Class frmCreateImage
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Close()
     End Sub
 

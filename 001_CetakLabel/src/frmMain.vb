@@ -14,7 +14,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles bGambar.Click
+    Private Sub bGambar_Click(sender As Object, e As EventArgs) Handles bGambar.Click
         JpTools.BukaForm(disp, frmCetakGambar, True, False)
         disp.BorderStyle = BorderStyle.FixedSingle
     End Sub
