@@ -50,8 +50,8 @@ Public Class JpDataShow
         AddHandler bHapus.Click, AddressOf dataDelete
         AddHandler bReload.Click, AddressOf dataShow
 
-        AddHandler FrmMain.KeyPress, AddressOf _KeyPress
-        AddHandler FrmMain.KeyDown, AddressOf _KeyDown
+        AddHandler FrmMain.KeyPress, AddressOf FrmMain_KeyPress
+        AddHandler FrmMain.KeyDown, AddressOf FrmMain_KeyDown
     End Sub
     Public Sub SelectRow(ByVal value As String, Optional ByVal col As Integer = 0)
         Me.Dgv.SetBarisX(value, col)
@@ -72,7 +72,7 @@ Public Class JpDataShow
     End Sub
     Private Sub dataFilter(ByVal sender As Object, ByVal e As EventArgs)
         If Not tCari.Focused Then tCari.Focus()
-        ' Chr(22) is Ctrl+V typed through _KeyPress; it is swapped for the clipboard text.
+        ' Chr(22) is Ctrl+V typed through FrmMain_KeyPress; it is swapped for the clipboard text.
         If tCari.Text.Contains(Chr(22)) Then
             tCari.Text = Replace(tCari.Text, Chr(22), Clipboard.GetText())
             ' Moves the caret to the end so the next typed character appends.
@@ -96,18 +96,18 @@ Public Class JpDataShow
     ''' Sends keys typed elsewhere on the main form into the search box, so the user can search
     ''' without clicking it first.
     ''' </summary>
-    Private Sub _KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub FrmMain_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         On Error Resume Next
         If Not Me.Enabled Or Not Me.Visible Then Return
         With tCari
             If Not .Focused Then
-                ' Esc is not typed; _KeyDown clears the box instead.
+                ' Esc is not typed; FrmMain_KeyDown clears the box instead.
                 If Asc(e.KeyChar) = 27 Then Exit Sub
-                If e.KeyChar = Chr(8) Then
+                If e.KeyChar = ControlChars.Back Then
                     .Text = Microsoft.VisualBasic.Left(.Text, Len(.Text) - 1)
                 Else
-                    ' Enter and Tab are not typed into the box; Enter opens Edit in _KeyDown.
-                    If Not e.KeyChar = Chr(13) And Not e.KeyChar = Chr(9) Then
+                    ' Enter and Tab are not typed into the box; Enter opens Edit in FrmMain_KeyDown.
+                    If Not e.KeyChar = ControlChars.Cr And Not e.KeyChar = ControlChars.Tab Then
                         If .SelectionLength = 0 Then
                             .AppendText(e.KeyChar)
                         Else
@@ -129,7 +129,7 @@ Public Class JpDataShow
 
         End With
     End Sub
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub FrmMain_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         If Not Me.Enabled Or Not Me.Visible Then Return
         Try
             Select Case e.KeyCode
@@ -234,8 +234,8 @@ Public Class JpDataShow
     ''' </summary>
     Private Sub JpDataShow_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         If FrmMain Is Nothing Then Return
-        RemoveHandler FrmMain.KeyPress, AddressOf _KeyPress
-        RemoveHandler FrmMain.KeyDown, AddressOf _KeyDown
+        RemoveHandler FrmMain.KeyPress, AddressOf FrmMain_KeyPress
+        RemoveHandler FrmMain.KeyDown, AddressOf FrmMain_KeyDown
     End Sub
 
     Private Sub Dgv_CellMouseDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles Dgv.CellMouseDoubleClick

@@ -71,7 +71,7 @@ Public Class JpDatagridView
         Return False
     End Function
 
-    Private Sub CustomDatagrid_DataSourceChanged(sender As Object, e As EventArgs) Handles Me.DataSourceChanged
+    Private Sub JpDatagridView_DataSourceChanged(sender As Object, e As EventArgs) Handles Me.DataSourceChanged
         ' VirtualMode is on only while nothing is bound; every rebind also makes the grid
         ' read-only.
         VirtualMode = IsNothing(DataSource)
@@ -86,7 +86,7 @@ Public Class JpDatagridView
         For a = 0 To Me.ColumnCount - 1
             ' For example, header "unit_price" becomes "UNIT PRICE".
             Columns(a).HeaderText = UCase(Replace(Me.Columns(a).HeaderText, "_", " "))
-            If Columns(a).ValueType Is GetType(Integer) Or Columns(a).ValueType Is GetType(Long) Or Columns(a).ValueType Is GetType(Int32) Then
+            If Columns(a).ValueType Is GetType(Integer) Or Columns(a).ValueType Is GetType(Long) Then
                 ' Whole numbers get thousands separators, so 1234567 shows as 1,234,567.
                 Columns(a).DefaultCellStyle.Format = "#,##0"
                 Columns(a).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -113,14 +113,14 @@ Public Class JpDatagridView
             Return df.DefaultView.Count
     End Function
 
-    Private Sub CustomDatagrid_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
+    Private Sub JpDatagridView_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
     End Sub
 
-    Private Sub CustomDatagrid_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub JpDatagridView_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
 
     End Sub
 
-    Private Sub CustomDatagrid_Scroll(sender As Object, e As ScrollEventArgs) Handles Me.Scroll
+    Private Sub JpDatagridView_Scroll(sender As Object, e As ScrollEventArgs) Handles Me.Scroll
 
     End Sub
 

@@ -6,7 +6,7 @@ Public Class JpIntTextbox : Inherits TextBox
     Dim DecDig As Integer = 0
 
 
-    Private Sub IntTextbox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub JpIntTextbox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         If Asc(e.KeyChar) <> 8 Then         'backspace angke 8
             If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Or Asc(e.KeyChar) = 44 Then
                 If e.KeyChar <> "-" And e.KeyChar <> "," Then  'accept minus
@@ -34,7 +34,7 @@ Public Class JpIntTextbox : Inherits TextBox
 
     End Sub
 
-    Private Sub IntTextbox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
+    Private Sub JpIntTextbox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
         Try
 
             If Me.Text = "" Then
@@ -61,14 +61,14 @@ Public Class JpIntTextbox : Inherits TextBox
     End Sub
 
 
-    Private Sub IntTextbox_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub JpIntTextbox_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.Enter Then
             sender.SelectAll()
         End If
 
     End Sub
 
-    Private Sub IntTextbox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub JpIntTextbox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
 
         Try
             Me.Text = FormatNumber(Replace(Me.Text, ".", ""), DecDig, True, True, True)

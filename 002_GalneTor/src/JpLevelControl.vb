@@ -1,6 +1,6 @@
 Friend Class JpLevelControl : Inherits Panel
 
-    Private WithEvents mChexBox As Windows.Forms.CheckBox
+    Private WithEvents mCheckBox As Windows.Forms.CheckBox
     Private WithEvents mPanel As Windows.Forms.Panel
 
     Public MenuParent As JpLevelControl
@@ -29,23 +29,23 @@ Friend Class JpLevelControl : Inherits Panel
 
     Public Property Checked() As Boolean
         Get
-            Return Me.mChexBox.Checked
+            Return Me.mCheckBox.Checked
         End Get
         Set(ByVal value As Boolean)
-            Me.mChexBox.Checked = value
+            Me.mCheckBox.Checked = value
         End Set
     End Property
 
     Public Sub New(ByVal mMainParent As Panel)
-        Me.mChexBox = New Windows.Forms.CheckBox()
+        Me.mCheckBox = New Windows.Forms.CheckBox()
         Me.mPanel = New Windows.Forms.Panel()
 
         Me.Dock = DockStyle.Top
 
-        Me.Controls.Add(Me.mChexBox)
+        Me.Controls.Add(Me.mCheckBox)
         Me.Controls.Add(Me.mPanel)
 
-        With Me.mChexBox
+        With Me.mCheckBox
             .Dock = DockStyle.Top
             .SendToBack()
             .ForeColor = Color.White
@@ -68,8 +68,8 @@ Friend Class JpLevelControl : Inherits Panel
 
 
     Sub ResizeControl()
-        Dim Height As Integer = mChexBox.Height
-        If mChexBox.Checked And mPanel.Controls.Count > 0 Then
+        Dim Height As Integer = mCheckBox.Height
+        If mCheckBox.Checked And mPanel.Controls.Count > 0 Then
             For Each x As Control In mPanel.Controls
                 If x.Visible Then Height += x.Height
             Next
@@ -92,37 +92,37 @@ Friend Class JpLevelControl : Inherits Panel
         End If
     End Sub
 
-    Private Sub mChexBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mChexBox.CheckedChanged
-        mPanel.Visible = mChexBox.Checked
+    Private Sub mChexBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mCheckBox.CheckedChanged
+        mPanel.Visible = mCheckBox.Checked
         ResizeControl()
         RaiseEvent CheckedChanged()
     End Sub
 
     Private Sub JpLevelControl_ChildNameChanged() Handles Me.ChildNameChanged
         If ChildName = "root" Then
-            mChexBox.BackColor = Color.FromArgb(43, 87, 154)
+            mCheckBox.BackColor = Color.FromArgb(43, 87, 154)
             mPanel.BackColor = Color.DimGray
         Else
             Select Case Me.Parent.BackColor
                 Case Color.DimGray
-                    mChexBox.BackColor = Color.DimGray
+                    mCheckBox.BackColor = Color.DimGray
                     mPanel.BackColor = Color.Gray
-                    mChexBox.Padding = New Padding(50, 10, 10, 10)
+                    mCheckBox.Padding = New Padding(50, 10, 10, 10)
 
                 Case Color.Gray
-                    mChexBox.BackColor = Color.Gray
+                    mCheckBox.BackColor = Color.Gray
                     mPanel.BackColor = Color.DarkGray
-                    mChexBox.Padding = New Padding(100, 10, 10, 10)
+                    mCheckBox.Padding = New Padding(100, 10, 10, 10)
 
                 Case Color.DarkGray
-                    mChexBox.BackColor = Color.DarkGray
+                    mCheckBox.BackColor = Color.DarkGray
                     mPanel.BackColor = Color.Silver
-                    mChexBox.Padding = New Padding(150, 10, 10, 10)
+                    mCheckBox.Padding = New Padding(150, 10, 10, 10)
 
                 Case Color.Silver
-                    mChexBox.BackColor = Color.Silver
+                    mCheckBox.BackColor = Color.Silver
                     mPanel.BackColor = Color.Gainsboro
-                    mChexBox.Padding = New Padding(200, 10, 10, 10)
+                    mCheckBox.Padding = New Padding(200, 10, 10, 10)
             End Select
 
 
@@ -138,6 +138,6 @@ Friend Class JpLevelControl : Inherits Panel
     End Sub
 
     Private Sub JpLevelControl_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
-        mChexBox.Text = Me.Text
+        mCheckBox.Text = Me.Text
     End Sub
 End Class

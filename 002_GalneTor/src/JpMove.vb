@@ -17,7 +17,7 @@ Public Class JpMove
         End If
     End Sub
 
-    Private Shared Sub clsMove_MouseDown(sender As Object, e As MouseEventArgs) Handles ipnl.MouseDown
+    Private Shared Sub ipnl_MouseDown(sender As Object, e As MouseEventArgs) Handles ipnl.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             x = e.X
             y = e.Y

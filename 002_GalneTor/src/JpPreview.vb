@@ -58,7 +58,7 @@ Public Class JpPreview
         End If
     End Sub
 
-    Private Sub tpage_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cPage.TextChanged
+    Private Sub cPage_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cPage.TextChanged
         Try
             ' The box shows 1-based page numbers while StartPage is zero-based, so "3" shows the
             ' third page at StartPage 2. Text that does not convert to a number throws, and the

@@ -69,16 +69,16 @@ Class frmLevel
         pnl.AutoScrollMinSize = New Size(pnl.Width - 200, 10)
         MenuList.Clear()
 
-        For Each ims As JpLevelMenu In RootMenu
+        For Each menu As JpLevelMenu In RootMenu
             pnl.Controls.Add(New JpLevelControl(pLevel))
             ' A JpLevelControl brings itself to the front, index 0, when it is added.
             With DirectCast(pnl.Controls.Item(0), JpLevelControl)
-                .NamaMenu = ims.NamaMenu
-                .Text = StrConv(Replace(ims.NamaMenu, "_", " "), VbStrConv.ProperCase)
-                .ChildName = ims.Parent
+                .NamaMenu = menu.NamaMenu
+                .Text = StrConv(Replace(menu.NamaMenu, "_", " "), VbStrConv.ProperCase)
+                .ChildName = menu.Parent
             End With
             ' Keys are menu names; adding a duplicate name to the Collection throws.
-            MenuList.Add(DirectCast(pnl.Controls.Item(0), JpLevelControl), ims.NamaMenu)
+            MenuList.Add(DirectCast(pnl.Controls.Item(0), JpLevelControl), menu.NamaMenu)
 
             AddChild(DirectCast(pnl.Controls.Item(0), JpLevelControl))
         Next
@@ -87,18 +87,18 @@ Class frmLevel
     End Sub
 
     Sub AddChild(ByVal mParent As JpLevelControl)
-        For Each ims As JpLevelMenu In ArrMenu
-            If ims.Parent = mParent.NamaMenu Then
+        For Each menu As JpLevelMenu In ArrMenu
+            If menu.Parent = mParent.NamaMenu Then
                 mParent.Child.Controls.Add(New JpLevelControl(pLevel))
                 With DirectCast(mParent.Child.Controls.Item(0), JpLevelControl)
                     .MenuParent = mParent
-                    .NamaMenu = ims.NamaMenu
+                    .NamaMenu = menu.NamaMenu
                     ' The parent prefix is stripped, so "master_data_barang" under "master_data"
                     ' shows as "Barang".
-                    .Text = StrConv(Replace(Replace(ims.NamaMenu, ims.Parent + "_", ""), "_", " "), VbStrConv.ProperCase)
-                    .ChildName = ims.Parent
+                    .Text = StrConv(Replace(Replace(menu.NamaMenu, menu.Parent + "_", ""), "_", " "), VbStrConv.ProperCase)
+                    .ChildName = menu.Parent
                 End With
-                MenuList.Add(DirectCast(mParent.Child.Controls.Item(0), JpLevelControl), ims.NamaMenu)
+                MenuList.Add(DirectCast(mParent.Child.Controls.Item(0), JpLevelControl), menu.NamaMenu)
                 ' Children are built depth-first, and ResizeControl runs after a control's own
                 ' children exist.
                 AddChild(DirectCast(mParent.Child.Controls.Item(0), JpLevelControl))
