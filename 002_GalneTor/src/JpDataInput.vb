@@ -240,7 +240,7 @@ Public Class JpDataInput
                         Case JpDataItem.JpKelasItem.ItemCode
                             Label.Padding = New Padding(0, 3, 0, 9)
                             Dim t As JpItemCode = item.Items
-                            control = CType(item.Items, Object).textbox
+                            control = t.textbox
                         Case JpDataItem.JpKelasItem.Reguler
                             Label.Padding = New Padding(0, 3, 0, 9)
                             Select Case item.JenisItem
@@ -252,7 +252,6 @@ Public Class JpDataInput
                                 Case JpDataItem.JpJenisItem.AccountingData
                                     control = New JpIntTextbox
                             End Select
-                            Dim txt As TextBox = control
                         Case Else
                             control = New ComboBox
                             With CType(control, ComboBox)
@@ -453,7 +452,6 @@ Public Class JpDataInput
             For a = 0 To ListItem.Count() - 1
                 Dim itm As JpDataItem = ListItem(a)
                 If itm.KelasItem = JpDataItem.JpKelasItem.AdaptifItem Then
-                    Dim adaptif As JpAdaptifItem = itm.Items
                     For Each ctrl As Control In flp2.Controls
                         If ctrl.AccessibleName = itm.NamaItem Then
                             If ctrl.Text = "" Or ctrl.Text = "0" Then
@@ -525,7 +523,7 @@ Public Class JpDataInput
                 If ID.Length > 0 Then
                     .Edit(ID & "='" & Replace(Me(ID), "'", "''") & "' " & IIf(Filter = "", "", " and " & Filter))
                 Else
-                    Dim item As JpDataItem = ListItem.Where(Function(w) w.NamaItem.ToString.ToLower = ID.ToLower()).Select(Function(t) t).ElementAtOrDefault(0)
+                    Dim item As JpDataItem = ListItem.Where(Function(w) w.NamaItem.ToLower = ID.ToLower()).ElementAtOrDefault(0)
                     .Edit(item.NamaItem & "='" & Replace(Me(ID), "'", "''") & "' " & IIf(item.Filter = "", "", " and " & item.Filter))
                 End If
             Else : .Add()
@@ -535,14 +533,13 @@ Public Class JpDataInput
             For a = 0 To ListItem.Count() - 1
                 Dim item As JpDataItem = ListItem(a)
                 If item.KelasItem = JpDataItem.JpKelasItem.AdaptifItem Then
-                    Dim itm = CType(item.Items, JpAdaptifItem)
-                    Dim xx As New List(Of String)
+                    Dim parts As New List(Of String)
                     For Each ctrl As Control In flp2.Controls
                         If ctrl.AccessibleName = item.NamaItem Then
-                            xx.Add(ctrl.Text)
+                            parts.Add(ctrl.Text)
                         End If
                     Next
-                    .Items(item.NamaItem, String.Join("|", xx.ToArray), False)
+                    .Items(item.NamaItem, String.Join("|", parts.ToArray), False)
                 ElseIf item.KelasItem = JpDataItem.JpKelasItem.ItemPassword Then
                     Dim ctrl As TextBox = ListControl(a)
                     Dim passdata As JpPasswordData = item.Items

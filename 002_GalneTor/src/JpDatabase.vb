@@ -62,7 +62,7 @@ Public Class JpDatabase
         End Try
     End Function
     Public Function Connect(Optional ByVal Prompt As Boolean = True) As Boolean
-        Dim intErrCode As Integer = 0, ConnectionString As String, ErrCode As Integer = 2
+        Dim ConnectionString As String
         ConnectionString = New MySqlConnectionStringBuilder("Allow User Variables=True") With {
             .Server = Server, .UserID = UserID, .Password = Password, .Port = Port}.ConnectionString
 
@@ -299,14 +299,7 @@ Public Class JpDatabase
                         idx.Add("@param" & i)
                         Select Case paramObject(i)?.GetType
                             Case GetType(Bitmap)
-                                Dim PictureBox As New PictureBox
-                                With PictureBox
-                                    .Image = paramObject(i)
-                                    .Size = New Size(200, 100)
-                                    .SizeMode = PictureBoxSizeMode.StretchImage
-                                End With
-                                .Parameters.AddWithValue("@param" & i, JpTools.imgToArray(PictureBox.Image))
-                                PictureBox.Dispose()
+                                .Parameters.AddWithValue("@param" & i, JpTools.imgToArray(paramObject(i)))
                             Case Else
                                 .Parameters.AddWithValue("@param" & i, paramObject(i))
                         End Select

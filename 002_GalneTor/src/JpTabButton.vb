@@ -88,16 +88,14 @@ Public Class JpTabButton
         ' shape matches the parent.
         Dim bm As New Bitmap(Width, Height)
         Dim g As Graphics = Graphics.FromImage(bm)
-        Dim p As New Pen(Color.Black, 3)
         g.Clear(Parent.BackColor)
-        Dim drawPen As New Pen(Brushes.Black)
 
         Dim gph As New GraphicsPath()
         Dim mBackColor As Color
         Dim mForeColor As Color
         ' Selected tabs start at y 0 and others at y 8, so a selected tab looks 8 px taller. The
         ' text is moved down by half the offset, 4 px, to stay centred in the visible shape.
-        Dim xTopRight As Object = If(IsSelected, 0, 8)
+        Dim yTop As Integer = If(IsSelected, 0, 8)
         'If selected then 0 else 8
         Dim xTopLeft As Integer = 0
         Dim xBottomRight As Integer = Width
@@ -130,9 +128,9 @@ Public Class JpTabButton
 
         ' CornerRadius is the arc's width and height, so the visible radius is half of it. Only
         ' the top corners are rounded, and the bottom corners are square.
-        gph.AddArc(xTopLeft, xTopRight, CornerRadius, CornerRadius, 180, 90)
+        gph.AddArc(xTopLeft, yTop, CornerRadius, CornerRadius, 180, 90)
 
-        gph.AddArc(xBottomRight - CornerRadius, xTopRight, CornerRadius, CornerRadius, 270, 90)
+        gph.AddArc(xBottomRight - CornerRadius, yTop, CornerRadius, CornerRadius, 270, 90)
 
         gph.AddLine(xBottomRight, CornerRadius, xBottomRight, yBottomRight)
         gph.AddLine(xBottomRight, yBottomRight, xTopLeft, yBottomRight)
@@ -146,13 +144,11 @@ Public Class JpTabButton
 
         g.DrawString(Text, Font, foreBrush,
                      CSng((Width / 2) - (GetTextSize().Width / 2)),
-                     CSng(Height / 2 - GetTextSize().Height / 2 + xTopRight / 2))
+                     CSng(Height / 2 - GetTextSize().Height / 2 + yTop / 2))
 
         pevent.Graphics.DrawImage(bm, 0, 0)
         backBrush.Dispose()
         foreBrush.Dispose()
-        p.Dispose()
-        drawPen.Dispose()
         gph.Dispose()
         bm.Dispose()
         g.Dispose()

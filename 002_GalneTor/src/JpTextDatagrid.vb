@@ -327,12 +327,12 @@ Partial Public Class JpTextDatagrid
                 If Microsoft.VisualBasic.Asc(e.KeyChar) = 27 Then ' Esc
                     Exit Sub
 
-                ElseIf e.KeyChar = Chr(8) Then ' Backspace
+                ElseIf e.KeyChar = ControlChars.Back Then ' Backspace
                     ' On empty text Left receives -1 and raises an error, which On Error Resume
                     ' Next passes over, so the text stays empty.
                     .Text = Strings.Left(.Text, (Len(.Text) - 1))
 
-                ElseIf Not e.KeyChar = Chr(13) And Not e.KeyChar = Chr(9) Then
+                ElseIf Not e.KeyChar = ControlChars.Cr And Not e.KeyChar = ControlChars.Tab Then
                     If .SelectionLength = 0 Then
                         .AppendText(e.KeyChar)
                     Else
