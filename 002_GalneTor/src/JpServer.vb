@@ -191,18 +191,18 @@ Public Class JpServer
         If Not JpStartUp.InstallDb Then Return
         Try
             With database
-                .Reader = .ExecuteReader("select * from tbaplikasi where versi<" & CStr(ArrDb.Count), True, True, True)
+                .Reader = .ExecuteReader("select * from tbaplikasi where versi<" & ArrDb.Count, True, True, True)
                 If .Reader.HasRows And ArrDb.Count > 0 Then
                     .Reader.Read()
                     Application.DoEvents()
 
                     For i = .Reader(0) To ArrDb.Count - 1
-                        lInfo.Text = "Sedang mengupdate database " & CStr(i + 1) & "/" & ArrDb.Count
+                        lInfo.Text = "Sedang mengupdate database " & i + 1 & "/" & ArrDb.Count
                         Application.DoEvents()
 
                         RunInBackground(AddressOf EksDB, ArrDb(i))
                         If bEksDB Then
-                            .Execute("update tbaplikasi set versi=" & CStr(i + 1), True, True, True, Nothing)
+                            .Execute("update tbaplikasi set versi=" & i + 1, True, True, True, Nothing)
                         Else
                             Exit For
                         End If

@@ -116,7 +116,7 @@ Partial Public Class JpTextDatagrid
 
         Dim i As Integer
         For i = 0 To selectedComponents.Length - 1
-            If CType(SelectionService.PrimarySelection, IComponent) Is CType(selectedComponents(i), IComponent) Then
+            If SelectionService.PrimarySelection Is selectedComponents(i) Then
                 selectedComponentNames = CType(selectedComponents(i), IComponent).Site.Name
             End If
         Next i

@@ -78,7 +78,7 @@ Class frmLevel
                 .ChildName = menu.Parent
             End With
             ' Keys are menu names; adding a duplicate name to the Collection throws.
-            MenuList.Add(DirectCast(pnl.Controls.Item(0), JpLevelControl), menu.NamaMenu)
+            MenuList.Add(pnl.Controls.Item(0), menu.NamaMenu)
 
             AddChild(DirectCast(pnl.Controls.Item(0), JpLevelControl))
         Next
@@ -98,7 +98,7 @@ Class frmLevel
                     .Text = StrConv(Replace(Replace(menu.NamaMenu, menu.Parent + "_", ""), "_", " "), VbStrConv.ProperCase)
                     .ChildName = menu.Parent
                 End With
-                MenuList.Add(DirectCast(mParent.Child.Controls.Item(0), JpLevelControl), menu.NamaMenu)
+                MenuList.Add(mParent.Child.Controls.Item(0), menu.NamaMenu)
                 ' Children are built depth-first, and ResizeControl runs after a control's own
                 ' children exist.
                 AddChild(DirectCast(mParent.Child.Controls.Item(0), JpLevelControl))
