@@ -92,7 +92,7 @@ Friend Class JpLevelControl : Inherits Panel
         End If
     End Sub
 
-    Private Sub mChexBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mCheckBox.CheckedChanged
+    Private Sub mCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mCheckBox.CheckedChanged
         mPanel.Visible = mCheckBox.Checked
         ResizeControl()
         RaiseEvent CheckedChanged()
