@@ -20,7 +20,7 @@ Public Class StartUpTests
 
     <Fact>
     Public Sub StartBringsUpTheStoppedServerAndShowsTheNextForm_ASecondStartFindsItRunning()
-        Process.Start("bash", String.Format("""{0}/mysqld-service"" stop {1}", TestServer.Stubs, TestServer.Port)).WaitForExit()
+        TestServer.StopServer()
         Dim first As Form = Start()
         Assert.True(first.Visible)
         Assert.Equal("langkah uji", first.Tag)

@@ -26,4 +26,11 @@ Friend Module TestServer
         End If
         Return db
     End Function
+
+    ''' <summary>
+    ''' Stops the stand-in, as a user's first start finds the program's server.
+    ''' </summary>
+    Sub StopServer()
+        Process.Start("bash", String.Format("""{0}/mysqld-service"" stop {1}", Stubs, Port)).WaitForExit()
+    End Sub
 End Module

@@ -35,8 +35,15 @@ Friend Module TestStartUp
         Return nextForm
     End Function
 
+    ''' <summary>
+    ''' Starts the library where it is not running, from a stopped server as at a user's first
+    ''' start, so that it goes through RunServer whichever test runs first.
+    ''' </summary>
     Friend Sub EnsureStarted()
-        If Main Is Nothing Then Start()
+        If Main Is Nothing Then
+            TestServer.StopServer()
+            Start()
+        End If
     End Sub
 
     Friend Sub Wait(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 30)
